@@ -1,0 +1,22 @@
+''' <summary>
+''' One journal row of the cash book, copied from the reader by FrmJ400.fnSetReportData and
+''' written into REP_01 by the fnReportDataInsert_* functions. Numbers are kept as text; the
+''' text columns already hold SQL literals ('x' or NULL), because they go into the SQL as they are.
+''' </summary>
+Public Class clsfnReportDataInsert
+    Public KAIINN_NO As String
+    Public KAIINN_SNO As String
+    Public DENPYO_NEN As String
+    Public DENPYO_TUKI As String
+    Public DENPYO_HI As String
+    Public DENPYO_DATE As String
+    Public KAIINN_SYOUGOU As String
+    Public DENPYO_TEKIYOU As String
+    Public KARI_KAMOKU_CD As String
+    Public KAMOKU_NAMEA As String
+    Public KAMOKU_NAMEB As String
+    Public DENPYO_KINGAKU As String
+    Public KAIINN_ZEIKUBUN As String
+    Public ZEI_KUBUN_CD As String
+    Public ZEI_KUBUN As String
+End Class
