@@ -116,6 +116,7 @@ Namespace Global.DataDynamics.ActiveReports.Viewer
             zoom = Math.Max(25, Math.Min(400, percent))
             ' An even pixel size keeps a half-width character a whole number of pixels wide, so columns stay in line.
             pageBox.Font = New Font(PageFamily(), 2 * Math.Max(2, CInt(7 * zoom / 100)), GraphicsUnit.Pixel)
+            PerformLayout()   ' Mono shrinks the box to one line on a new font; this docks it back
         End Sub
 
         ''' <summary>A monospace family with Japanese glyphs twice as wide as the others, so that columns line up.</summary>
