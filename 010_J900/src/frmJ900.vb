@@ -8,7 +8,7 @@ Public Class frmJ900
     Private Declare Ansi Function Unlha Lib "UNLHA32.DLL" (ByVal Callhwnd As Integer, ByVal LHACommand As String, ByVal RetBuff As String, ByVal RetBuffSize As Integer) As Integer
     '-------------------------------------------------------------------------------
     'メール送信用
-    Private Declare Ansi Function SendMail Lib "bsmtp" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef szServer As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef szTo As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef szFrom As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef szSubject As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef szBody As String, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef szFile As String) As String
+    Private Declare Ansi Function SendMail Lib "bsmtp" (<MarshalAs(UnmanagedType.LPStr)> ByRef szServer As String, <MarshalAs(UnmanagedType.LPStr)> ByRef szTo As String, <MarshalAs(UnmanagedType.LPStr)> ByRef szFrom As String, <MarshalAs(UnmanagedType.LPStr)> ByRef szSubject As String, <MarshalAs(UnmanagedType.LPStr)> ByRef szBody As String, <MarshalAs(UnmanagedType.LPStr)> ByRef szFile As String) As String
     '*** DLL呼び出し追加　2012/7/10 to ***************************************************
 
     Public Function fnSendMail(ByVal utmp As String) As Integer
