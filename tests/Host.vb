@@ -61,6 +61,12 @@ Public Module Host
         End Using
     End Function
 
+    ' Adds one journal row (member 1) with its account codes split as the programs store them.
+    Public Sub Journal(day As Integer, kari As Integer, kasi As Integer, amount As Decimal, Optional sno As Integer = 1, Optional aite As Integer = 0)
+        Execute(String.Format("INSERT INTO DAT_SIWAKE VALUES (1,{0},{1},{2},{3},{4},(SELECT COUNT(*)+1 FROM DAT_SIWAKE),{5},{6},{7},{8},{9},{10},{11},'摘要',0,{12},0,0)",
+            sno, day \ 10000, day \ 100 Mod 100, day Mod 100, day, kari, kari \ 100, kari Mod 100, kasi, kasi \ 100, kasi Mod 100, amount, aite))
+    End Sub
+
     Public Sub Execute(sql As String)
         Using cn = Db(), cmd = cn.CreateCommand()
             cmd.CommandText = sql

@@ -11,7 +11,7 @@ Public Class MenuTests
         Dim watcher As New Threading.Thread(
             Sub()
                 Do While seen Is Nothing
-                    seen = Process.GetProcessesByName("JC00_5").FirstOrDefault()
+                    seen = Started("JC00_5.exe")
                     Threading.Thread.Sleep(100)
                 Loop
                 Threading.Thread.Sleep(2000)
@@ -22,4 +22,13 @@ Public Class MenuTests
         Assert.NotNull(seen)
         Assert.True(seen.HasExited)
     End Sub
+
+    ' The process whose command line names the program (Mono names started programs after its own binary).
+    Private Function Started(program As String) As Process
+        For Each p In Process.GetProcesses()
+            Dim cmdline = "/proc/" & p.Id & "/cmdline"
+            If IO.File.Exists(cmdline) AndAlso IO.File.ReadAllText(cmdline).Contains(program) Then Return p
+        Next
+        Return Nothing
+    End Function
 End Class
