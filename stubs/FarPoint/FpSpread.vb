@@ -38,6 +38,7 @@ Namespace FarPoint.Win.Spread
         Private ReadOnly mAncestorMap As New InputMap
         Private ReadOnly mText As New EditorTextBox
         Private ReadOnly mCombo As New EditorComboBox
+        Private ReadOnly mSink As New KeySink
         Private ReadOnly mVScroll As New VScrollBar
         Private ReadOnly mHScroll As New HScrollBar
         Private mEditor As Control              ' the open editor; Nothing when not editing
@@ -47,7 +48,7 @@ Namespace FarPoint.Win.Spread
         Private mShownRows As New List(Of Integer())   ' {row, y, height}
         Private mShownCols As New List(Of Integer())   ' {column, x, width}
         Private mAvailW, mAvailH As Integer     ' room for cells
-        Private mOwnFocus As Boolean            ' focus being moved by the grid itself
+        Private mFocusInside As Boolean         ' GotFocus raised and the focus not gone since
         Private mPreview As PrintPreviewDialog
 
         Public Sub New()
@@ -65,6 +66,9 @@ Namespace FarPoint.Win.Spread
                 c.TabStop = False
                 Controls.Add(c)
             Next
+            mSink.Grid = Me
+            mSink.SetBounds(-2, -2, 1, 1)
+            Controls.Add(mSink)
             AddHandler mVScroll.Scroll, AddressOf ScrollBarMoved
             AddHandler mHScroll.Scroll, AddressOf ScrollBarMoved
         End Sub
@@ -326,7 +330,7 @@ Namespace FarPoint.Win.Spread
             Using b As New SolidBrush(back)
                 g.FillRectangle(b, rect)
             End Using
-            Dim text As String = sh.DisplayText(row, column)
+            Dim text As String = If(mEditor IsNot Nothing AndAlso row = mEditRow AndAlso column = mEditCol, "", sh.DisplayText(row, column))
             If TypeOf ct Is ButtonCellType Then
                 ControlPaint.DrawButton(g, Rectangle.Inflate(rect, -2, -2), ButtonState.Normal)
                 text = DirectCast(ct, ButtonCellType).Text
@@ -459,12 +463,16 @@ Namespace FarPoint.Win.Spread
             Return True
         End Function
 
-        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+        Friend Shared Function IsSheetKey(ByVal keyData As Keys) As Boolean
             Select Case keyData And Keys.KeyCode
                 Case Keys.Left, Keys.Right, Keys.PageUp, Keys.PageDown
                     Return True
             End Select
-            Return IsGridKey(keyData) OrElse MyBase.IsInputKey(keyData)
+            Return IsGridKey(keyData)
+        End Function
+
+        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+            Return IsSheetKey(keyData) OrElse MyBase.IsInputKey(keyData)
         End Function
 
         ' Keys reach the grid's own KeyDown/KeyPress only when no editor is open.
@@ -510,21 +518,35 @@ Namespace FarPoint.Win.Spread
 
         ' ---------------------------------------------------------------- focus
 
+        ' The focus stays on a child: the open editor, else a key sink (Mono gives a container's
+        ' focus back to its last active child, so the grid itself cannot keep it).
         Private Sub FocusInside()
-            mOwnFocus = True
-            If mEditor IsNot Nothing Then mEditor.Focus() Else Focus()
-            mOwnFocus = False
+            If mEditor IsNot Nothing Then mEditor.Focus() Else mSink.Focus()
         End Sub
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
-            If mOwnFocus Then Return
-            MyBase.OnGotFocus(e)
-            If mEditor IsNot Nothing Then FocusInside()
+            ChildGotFocus()
+            FocusInside()
         End Sub
 
-        ' The editor taking focus from outside counts as the grid getting it.
-        Friend Sub EditorGotFocus()
-            If Not mOwnFocus Then MyBase.OnGotFocus(EventArgs.Empty)
+        ' GotFocus is raised once when the focus comes into the grid or its children from outside.
+        Friend Sub ChildGotFocus()
+            If mFocusInside Then Return
+            mFocusInside = True
+            MyBase.OnGotFocus(EventArgs.Empty)
+            If EditModePermanent AndAlso mEditor Is Nothing Then BeginInvoke(New MethodInvoker(Sub() StartEdit(Nothing)))
+        End Sub
+
+        Friend Sub ChildLostFocus()
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() mFocusInside = ContainsFocus))
+        End Sub
+
+        Friend Sub SinkKeyDown(ByVal e As KeyEventArgs)
+            OnKeyDown(e)
+        End Sub
+
+        Friend Sub SinkKeyPress(ByVal e As KeyPressEventArgs)
+            OnKeyPress(e)
         End Sub
 
         ' Focus going to another control ends the edit.
@@ -602,7 +624,7 @@ Namespace FarPoint.Win.Spread
             If mEditor Is Nothing Then Return
             Dim rect As Rectangle = CellRect(mEditRow, mEditCol)
             If rect.IsEmpty Then rect = New Rectangle(-1000, -1000, 50, 20)
-            mEditor.SetBounds(rect.X + 2, rect.Y + 2, rect.Width - 4, rect.Height - 4)
+            mEditor.SetBounds(rect.X + 2, rect.Y + Math.Max(1, (rect.Height - mEditor.Height) \ 2), rect.Width - 4, rect.Height - 4)
         End Sub
 
         ' Ends an open edit: the value is stored, EditModeOff and then (if it changed) Change are raised.
@@ -622,13 +644,9 @@ Namespace FarPoint.Win.Spread
             Else
                 value = mText.Text
             End If
-            Dim editor As Control = mEditor
+            Dim editor As Control = mEditor, hadFocus As Boolean = editor.ContainsFocus
             mEditor = Nothing
-            If refocus AndAlso editor.ContainsFocus Then
-                mOwnFocus = True
-                Focus()
-                mOwnFocus = False
-            End If
+            If refocus AndAlso hadFocus Then FocusInside()
             editor.Visible = False
             Dim changed As Boolean = keep AndAlso AsText(old) <> AsText(value)
             If changed Then sh.SetValue(row, column, value)
@@ -756,7 +774,40 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
-            Grid.EditorGotFocus()
+            Grid.ChildGotFocus()
+        End Sub
+
+        Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
+            MyBase.OnLostFocus(e)
+            Grid.ChildLostFocus()
+        End Sub
+    End Class
+
+    ' Takes the grid's keys while no editor is open.
+    Friend Class KeySink
+        Inherits Control
+        Friend Grid As FpSpread
+
+        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+            Return FpSpread.IsSheetKey(keyData) OrElse MyBase.IsInputKey(keyData)
+        End Function
+
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            Grid.SinkKeyDown(e)
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            Grid.SinkKeyPress(e)
+        End Sub
+
+        Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Grid.ChildGotFocus()
+        End Sub
+
+        Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
+            MyBase.OnLostFocus(e)
+            Grid.ChildLostFocus()
         End Sub
     End Class
 
@@ -780,7 +831,12 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
-            Grid.EditorGotFocus()
+            Grid.ChildGotFocus()
+        End Sub
+
+        Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
+            MyBase.OnLostFocus(e)
+            Grid.ChildLostFocus()
         End Sub
     End Class
 

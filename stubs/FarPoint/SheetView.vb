@@ -280,7 +280,7 @@ Namespace FarPoint.Win.Spread
         Private Shared Function CompareKey(ByVal a As Object, ByVal b As Object, ByVal ascending As Boolean) As Integer
             Dim sa As String = If(a Is Nothing OrElse IsDBNull(a), "", CStr(a))
             Dim sb As String = If(b Is Nothing OrElse IsDBNull(b), "", CStr(b))
-            If sa = "" OrElse sb = "" Then Return -(sa = "").CompareTo(sb = "")
+            If sa = "" OrElse sb = "" Then Return (sa = "").CompareTo(sb = "")
             Dim r As Integer
             If IsNumeric(sa) AndAlso IsNumeric(sb) Then
                 r = CDec(sa).CompareTo(CDec(sb))
