@@ -68,6 +68,7 @@ Namespace FarPoint.Win.Spread
             Next
             mSink.Grid = Me
             mSink.SetBounds(-2, -2, 1, 1)
+            mSink.TabStop = False
             Controls.Add(mSink)
             AddHandler mVScroll.Scroll, AddressOf ScrollBarMoved
             AddHandler mHScroll.Scroll, AddressOf ScrollBarMoved
@@ -534,11 +535,11 @@ Namespace FarPoint.Win.Spread
             If mFocusInside Then Return
             mFocusInside = True
             MyBase.OnGotFocus(EventArgs.Empty)
-            If EditModePermanent AndAlso mEditor Is Nothing Then BeginInvoke(New MethodInvoker(Sub() StartEdit(Nothing)))
+            If EditModePermanent AndAlso mEditor Is Nothing Then BeginInvoke(New MethodInvoker(Sub() If Not IsDisposed Then StartEdit(Nothing)))
         End Sub
 
         Friend Sub ChildLostFocus()
-            If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() mFocusInside = ContainsFocus))
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() mFocusInside = Not IsDisposed AndAlso ContainsFocus))
         End Sub
 
         Friend Sub SinkKeyDown(ByVal e As KeyEventArgs)
