@@ -104,7 +104,7 @@ Namespace FarPoint.Win.Spread.CellType
 
         ' The typed text as a number inside the limits; Nothing when it is empty or no number.
         Friend Function Parse(ByVal text As String) As Object
-            Dim t As String = text.Replace(Separator, "").Trim()
+            Dim t As String = text.Replace(",", "").Trim()
             If t = "" OrElse Not IsNumeric(t) Then Return Nothing
             Dim d As Decimal = Math.Round(CDec(t), DecimalPlaces)
             If d > MaximumValue Then d = CDec(MaximumValue)
