@@ -23,11 +23,12 @@ Public Class MenuTests
         Assert.True(seen.HasExited)
     End Sub
 
-    ' The process whose command line names the program (Mono names started programs after its own binary).
+    ' The process of this folder whose command line names the program (Mono names started programs after its own binary).
     Private Function Started(program As String) As Process
         For Each p In Process.GetProcesses()
             Dim cmdline = "/proc/" & p.Id & "/cmdline"
-            If IO.File.Exists(cmdline) AndAlso IO.File.ReadAllText(cmdline).Contains(program) Then Return p
+            If IO.File.Exists(cmdline) AndAlso IO.File.ReadAllText(cmdline).Contains(program) AndAlso
+                Mono.Unix.UnixPath.ReadLink("/proc/" & p.Id & "/cwd") = Folder Then Return p
         Next
         Return Nothing
     End Function
