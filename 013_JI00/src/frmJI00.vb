@@ -801,7 +801,7 @@ Public Class frmJI00
                             End If
                             posKai = posKai + 1
 
-                            lNen1 = lryNen1
+                            lNen1 = fnApp_KaikeiNen(lryNen1, lTuki, lThi)
                             lryTuki1 = lngkawa
 
 

@@ -540,9 +540,9 @@ Public Class frmJK00
 
                 Next
 
-                ' Return 1 means nothing to print. fnReportControl then shows a message and rolls
-                ' back.
-                If RecCnt = 0 Then
+                ' Return 1, after the last sub-account, means nothing to print in any of them.
+                ' fnReportControl then shows a message and rolls back.
+                If RecCnt = 0 And intE = dtHojyo.Rows.Count - 1 Then
                     If TCncn.State = ConnectionState.Open Then TCncn.Close()
                     Return 1
                 End If
@@ -583,7 +583,7 @@ Public Class frmJK00
 
                 Loop
 
-                If RecCnt = 0 Then
+                If RecCnt = 0 And intE = dtHojyo.Rows.Count - 1 Then
                     If TCncn.State = ConnectionState.Open Then TCncn.Close()
                     Return 1
                 End If
@@ -674,7 +674,7 @@ Public Class frmJK00
 
                 Next
 
-                If RecCnt = 0 Then
+                If RecCnt = 0 And intE = dtHojyo.Rows.Count - 1 Then
                     If TCncn.State = ConnectionState.Open Then TCncn.Close()
                     Return 1
                 End If
