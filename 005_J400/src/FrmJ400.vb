@@ -1530,8 +1530,8 @@ Public Class FrmJ400
             End If
 
             If IsDate(Wkay) = True Then
-                ' Mid from position 6 drops the four-digit year and slash, leaving the MM/DD part.
-                txtKaisiTukihi.Text = Mid(Wkay, 6, 5)
+                ' Written back as MM/DD whatever was typed ("2/1" too), as the code below reads it.
+                txtKaisiTukihi.Text = Format(CDate(Wkay), "MM/dd")
             Else
                 Beep()
                 MessageBox.Show("開始月日の入力が不正です。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1568,7 +1568,7 @@ Public Class FrmJ400
             End If
 
             If IsDate(Wkay) = True Then
-                txtSyuuryouTukihi.Text = Mid(Wkay, 6, 5)
+                txtSyuuryouTukihi.Text = Format(CDate(Wkay), "MM/dd")
             Else
                 Beep()
                 MessageBox.Show("終了月日の入力が不正です。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Warning)
