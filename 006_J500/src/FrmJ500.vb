@@ -1316,7 +1316,8 @@ Public Class FrmJ500
 
         '日付変換チェック
         If IsDate(w_txt) = True Then
-            txtKaisiTukihi.Text = Mid(w_txt, 6, 5)
+            ' Written back as MM/DD whatever was typed ("2/1" too), as the range check and the report read it.
+            txtKaisiTukihi.Text = Format(CDate(w_txt), "MM/dd")
         Else
             Beep()
             MessageBox.Show("開始月日の入力が不正です。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -1341,14 +1342,14 @@ Public Class FrmJ500
         w_i = InStr(1, w_txt, "/", 0)
         If w_i = 0 Then
             w_txt = Format(CInt(w_txt), "0000")
-            w_txt = w_nen2 & Microsoft.VisualBasic.Left(w_txt, 2) & "/" & Microsoft.VisualBasic.Right(w_txt, 2)
+            w_txt = w_nen2 & "/" & Microsoft.VisualBasic.Left(w_txt, 2) & "/" & Microsoft.VisualBasic.Right(w_txt, 2)
         Else
             w_txt = w_nen2 & "/" & w_txt
         End If
 
         '日付変換チェック
         If IsDate(w_txt) = True Then
-            txtSyuuryouTukihi.Text = Mid(w_txt, 6, 5)
+            txtSyuuryouTukihi.Text = Format(CDate(w_txt), "MM/dd")
         Else
             Beep()
             MessageBox.Show("終了月日の入力が不正です。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
