@@ -17,7 +17,8 @@ INSERT INTO MST_ZEIKUBUN VALUES
 -- YOBI4 1 sales/cost, 2 expense, 3 allowance etc., 4 asset, 5 liability/capital, 0 hidden;
 -- YOBI1 2 = profit-and-loss account; INPGNO = day-book line (YOBI2 1 receipts, 2 payments);
 -- TAIGNO / SONGNO / SYUGNO = line in the balance sheet / profit and loss / monthly report;
--- YOBI5 1 = day-book-only row (sub code 98 in, 99 out), named as its main account.
+-- YOBI5 1 = day-book-only row (sub code 98 in, 99 out), named as its main account;
+-- 5400 = the balance sheet's last right-hand line, which J700 fills with the balancing amount.
 INSERT INTO MST_KAMOKU (KAIINN_SNO, MKAMOKU_CD, KAMOKU_NAME, KAMOKU_ZAN, KAMOKU_HOJYO, KAMOKU_YOBI4,
   KAMOKU_YOBI1, KAMOKU_ZEIKUBUN, KAMOKU_INPGNO, KAMOKU_YOBI2, KAMOKU_INPNAME,
   KAMOKU_TAIGNO, KAMOKU_SONGNO, KAMOKU_SYUGNO, KAMOKU_YOBI5) VALUES
@@ -39,6 +40,7 @@ INSERT INTO MST_KAMOKU (KAIINN_SNO, MKAMOKU_CD, KAMOKU_NAME, KAMOKU_ZAN, KAMOKU_
   (1, 3600, '未払金',       1, 0, 5, 0, 0, 10, 2, '未払金支払',   3,  0, 0, 0),
   (1, 5200, '事業主借',     1, 0, 5, 0, 0,  0, 0, NULL,           4,  0, 0, 0),
   (1, 5300, '元入金',       1, 0, 5, 0, 0,  0, 0, NULL,           5,  0, 0, 0),
+  (1, 5400, '所得金額',     1, 0, 0, 0, 0,  0, 0, NULL,           6,  0, 0, 0),
   (1, 5500, '売上',         1, 1, 1, 2, 1,  1, 1, '売上',         0,  1, 1, 0),
   (1, 5501, '売上-01',      1, 0, 1, 2, 1,  0, 0, NULL,           0,  0, 0, 0),
   (1, 5502, '家事消費',     1, 0, 1, 2, 1,  0, 0, NULL,           0,  0, 0, 0),
@@ -71,6 +73,7 @@ INSERT INTO MST_KAMOKU (KAIINN_SNO, MKAMOKU_CD, KAMOKU_NAME, KAMOKU_ZAN, KAMOKU_
   (2, 3599, '保証金・敷金', 1, 0, 5, 0, 0, 12, 2, '保証金・敷金返却', 0, 0,  0, 1),
   (2, 5200, '事業主借',     1, 0, 5, 0, 0,  0, 0, NULL,             4,  0,  0, 0),
   (2, 5300, '元入金',       1, 0, 5, 0, 0,  0, 0, NULL,             5,  0,  0, 0),
+  (2, 5400, '所得金額',     1, 0, 0, 0, 0,  0, 0, NULL,             6,  0,  0, 0),
   (2, 5500, '収入55',       1, 1, 1, 2, 1,  1, 1, '収入55',         0,  1,  1, 0),
   (2, 5501, '収入55-01',    1, 0, 1, 2, 1,  0, 0, NULL,             0,  0,  0, 0),
   (2, 5600, '収入56',       1, 0, 1, 2, 1,  2, 1, '収入56',         0,  2,  2, 0),

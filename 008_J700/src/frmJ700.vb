@@ -93,6 +93,7 @@ Public Class frmJ700
         Dim Goukei_Zen, Goukei_Karikata_1, Goukei_Kasikata_1, Goukei_Zan_1 As Decimal
         Dim Goukei_Zen2, Goukei_Karikata_2, Goukei_Kasikata_2, Goukei_Zan_2 As Decimal
         Dim Insert_Count As Integer
+        Dim Left_Ari, Right_Ari As Boolean
         Dim Str_DateTRUE, Str_DateTRUE2 As String
         Dim FromDate_01, ToDate_01, FromDate_02, ToDate_02 As String
         Dim err, ex As Exception
@@ -225,15 +226,17 @@ Public Class frmJ700
         Goukei_Zen = 0 : Goukei_Karikata_1 = 0 : Goukei_Kasikata_1 = 0 : Goukei_Zan_1 = 0
         Goukei_Zen2 = 0 : Goukei_Karikata_2 = 0 : Goukei_Kasikata_2 = 0 : Goukei_Zan_2 = 0
 
-        ' Rows of the two lists are paired by position in KAMOKU_TAIGNO order. The loop stops at
-        ' the end of the shorter list, so only paired accounts reach the report.
+        ' Rows of the two lists are paired by position in KAMOKU_TAIGNO order. The loop runs to
+        ' the end of the longer list; a side whose list has ended is printed blank and adds 0.
         Do
-            If dr.Read() = False Then
+            Left_Ari = dr.Read()
+            Right_Ari = dr2.Read()
+            If Left_Ari = False And Right_Ari = False Then
                 Exit Do
             End If
-            If dr2.Read() = False Then
-                Exit Do
-            End If
+            ZenKei_Sagaku = 0 : Karikata_1 = 0 : Kasikata_1 = 0 : Zan_1 = 0
+            ZenKei_Zen = 0 : Karikata_2 = 0 : Kasikata_2 = 0 : Zan_2 = 0
+            If Left_Ari Then
             ' Codes are padded to two digits, e.g. 7 becomes "07".
             kamoku_cd = Format(CInt(NCK(dr("KAMOKU_CD").ToString, "0")), "00")
             ' The date passed is yyyyMMdd of the range start, e.g. "20230401". ZenKei_Sagaku from
@@ -265,6 +268,8 @@ Public Class frmJ700
             ' Zan_1 = ZenKei_Sagaku + Karikata_1 - Kasikata_1, e.g. 100,000 + 30,000 - 20,000 =
             ' 110,000.
             Zan_1 = ZenKei_Sagaku + Karikata_1 - Kasikata_1
+            End If
+            If Right_Ari Then
             mkamoku_cd = Format(CInt(NCK(dr2("KAMOKU_CD").ToString, "0")), "00")
             rtn = fnApp_ZenZan(objKaiinn.KaiinnSno, mkamoku_cd, Format(CInt(Nen), "0000") & Format(tuki, "00") & Microsoft.VisualBasic.Right(Format(objKaiinn.Kisyunbi, "0000"), 2), ZenKei_Kasi, ZenKei_Zan, ZenKei_Zen, 1)
             If rtn <> 0 Then
@@ -292,6 +297,7 @@ Public Class frmJ700
             End If
             ' The right side uses the opposite signs: 50,000 - 10,000 + 25,000 = 65,000.
             Zan_2 = ZenKei_Zen - Karikata_2 + Kasikata_2
+            End If
             ' For account 5400 the fetched figures are replaced by a balancing amount. The left
             ' totals must be added first, because ZenKei_Zen becomes left opening total minus
             ' right opening total so far, and Zan_2 becomes left closing total minus right closing
@@ -299,7 +305,7 @@ Public Class frmJ700
             ' Karikata_2 + Kasikata_2 = Zan_2 still holds. Example: totals 500 and 400 give
             ' ZenKei_Zen 100; totals 800 and 650 give Zan_2 150; Kasikata_2 is 50. Right after
             ' this row both sides' totals are equal, and pairs read later are added as usual.
-            If NCK(dr2("MKAMOKU_CD").ToString, "") = "5400" Then
+            If Right_Ari AndAlso NCK(dr2("MKAMOKU_CD").ToString, "") = "5400" Then
                 Goukei_Zen = Goukei_Zen + ZenKei_Sagaku
                 Goukei_Karikata_1 = Goukei_Karikata_1 + Karikata_1
                 Goukei_Kasikata_1 = Goukei_Kasikata_1 + Kasikata_1
@@ -355,12 +361,12 @@ Public Class frmJ700
             SQL = SQL & Microsoft.VisualBasic.Right(ToDate_01, 2) & ","
             SQL = SQL & ToDate_01 & ","
             SQL = SQL & VC2(objKaiinn.Syougou) & ","
-            SQL = SQL & VC2(NCK(dr("KAMOKU_TAINAME").ToString, "")) & ","
+            SQL = SQL & VC2(If(Left_Ari, NCK(dr("KAMOKU_TAINAME").ToString, ""), "")) & ","
             SQL = SQL & CStr(ZCK(ZenKei_Sagaku, "NULL")) & ","
             SQL = SQL & CStr(ZCK(Karikata_1, "NULL")) & ","
             SQL = SQL & CStr(ZCK(Kasikata_1, "NULL")) & ","
             SQL = SQL & CStr(ZCK(Zan_1, "NULL")) & ","
-            SQL = SQL & VC2(NCK(dr2("KAMOKU_TAINAME").ToString, "")) & ","
+            SQL = SQL & VC2(If(Right_Ari, NCK(dr2("KAMOKU_TAINAME").ToString, ""), "")) & ","
             SQL = SQL & CStr(ZCK(ZenKei_Zen, "NULL")) & ","
             SQL = SQL & CStr(ZCK(Karikata_2, "NULL")) & ","
             SQL = SQL & CStr(ZCK(Kasikata_2, "NULL")) & ","
