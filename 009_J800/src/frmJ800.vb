@@ -5,6 +5,8 @@ Public Class frmJ800
 
     'シリアル№
     Dim serialNo As Integer
+    '年号(帳票見出し用、例 "令和08年")
+    Public swnengou As String
 
     '---------------------------------------------------------------------
     '機能：報告書レコード作成処理
@@ -280,8 +282,8 @@ Public Class frmJ800
             ' date comes from fnApp_KaikeiLastDate rather than from adding six months.
             nMD = DateAdd(DateInterval.Month, 6, CDate(kaisihi))
 
-            nKaisihizuke = Format(Year(nMD), "0000") & Format(Month(nMD), "00") & Format(Day(nMD), "00")
-            KaisiTuki = Format(Year(nMD), "0000") & "/" & Format(Month(nMD), "00") & "/" & Format(Day(nMD), "00")
+            nKaisihizuke = Format(Year(nMD), "0000") & Format(Month(nMD), "00") & Format(DateAndTime.Day(nMD), "00")
+            KaisiTuki = Format(Year(nMD), "0000") & "/" & Format(Month(nMD), "00") & "/" & Format(DateAndTime.Day(nMD), "00")
 
             Syuuryoubi = fnApp_KaikeiLastDate(Swtaisyounen)
             Tuki = Microsoft.VisualBasic.Left(Syuuryoubi, 4) & "/" & Mid(Syuuryoubi, 5, 2) & "/" & Microsoft.VisualBasic.Right(Syuuryoubi, 2)
@@ -289,7 +291,7 @@ Public Class frmJ800
         End If
 
         '年号を取得
-        Dim dateTar As New DateTime(Swtaisyounen, Month(kaisihi), Day(kaisihi))
+        Dim dateTar As New DateTime(Swtaisyounen, Month(kaisihi), DateAndTime.Day(kaisihi))
         Dim nEra As Integer = swkengen.GetEra(dateTar)   ' ←ここで明治、大正、昭和、平成、令和を判定
         ' JapaneseCalendar numbers eras from 1 (Meiji), hence the minus one; entries 5 and 6 fill
         ' any later era number. Dates before the Meiji era make GetEra throw.
