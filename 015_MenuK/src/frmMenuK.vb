@@ -209,7 +209,8 @@ Public Class frmMenuK
     'ヘルプファイル起動
     Private Sub ヘルプToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ヘルプToolStripMenuItem.Click
         ' The relative file name is resolved against the current directory and opened by the
-        ' program associated with its file type. The menu does not wait for it.
-        System.Diagnostics.Process.Start("操作マニュアルV5.pdf")
+        ' program associated with its file type (Mono's shell-open does not reach it: xdg-open does).
+        ' The menu does not wait for it.
+        System.Diagnostics.Process.Start("xdg-open", "操作マニュアルV5.pdf")
     End Sub
 End Class
