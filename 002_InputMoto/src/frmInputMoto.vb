@@ -1230,7 +1230,7 @@ Public Class frmInputMoto
         day1 = DateAdd(DateInterval.Year, 1, kibi)
         lastDay = DateAdd(DateInterval.Day, -1, kibi)
 
-        txtSyuuryouTukihi.Text = Format(Month(lastDay), "00") & "/" & Format(Day(lastDay), "00")
+        txtSyuuryouTukihi.Text = Format(Month(lastDay), "00") & "/" & Format(DateAndTime.Day(lastDay), "00")
 
         txtSNo.Text = "1"
 
@@ -1836,11 +1836,11 @@ Public Class frmInputMoto
 
         sh = sprdMoto.Sheets(0)
 
-        If e.KeyCode = Microsoft.VisualBasic.vbKeyReturn And e.Shift = False Then
+        If e.KeyCode = Keys.Return And e.Shift = False Then
 
             Exit Sub
 
-        ElseIf e.KeyCode = Microsoft.VisualBasic.vbKeyReturn And e.Shift = True Then
+        ElseIf e.KeyCode = Keys.Return And e.Shift = True Then
 
             sbSetActiveCell(sh, sh.ActiveRowIndex, sh.ActiveColumnIndex, sh.ActiveRowIndex + 1, 0, ColorTranslator.FromOle(RGB(249, 255, 227)))
 
@@ -1849,7 +1849,7 @@ Public Class frmInputMoto
         sh.Cells(sh.ActiveRowIndex, 14).Value = 1
 
         ' Backspace in 摘要 drops the codes that came with the selected 摘要.
-        If sh.ActiveColumnIndex = 5 And e.KeyCode = Microsoft.VisualBasic.vbKeyBack Then
+        If sh.ActiveColumnIndex = 5 And e.KeyCode = Keys.Back Then
             sh.Cells(sh.ActiveRowIndex, 10).Value = ""
             sh.Cells(sh.ActiveRowIndex, 6).Value = ""
             sh.Cells(sh.ActiveRowIndex, 8).Value = ""
