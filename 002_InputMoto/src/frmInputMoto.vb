@@ -1291,8 +1291,10 @@ Public Class frmInputMoto
 
         rc = fnSaveData()
 
-        gChangeItemF = 0
-        gChangeKamokuCodeF = 0
+        If rc = 0 Then
+            gChangeItemF = 0
+            gChangeKamokuCodeF = 0
+        End If
 
     End Sub
 
@@ -1323,6 +1325,7 @@ Public Class frmInputMoto
 
         '相手先コンボをクリア
         cmbAiteCD.Items.Clear()
+        cmbAiteCD.Text = ""
 
         '伝票日付 YYYYMMDD
         strNen = Format(CInt(lblNen.Text), "0000") & Format(commonApp.objKaiinn.Kisyunbi, "0000")

@@ -362,8 +362,10 @@ Namespace FarPoint.Win.Spread
             If Not sh.InRange(row, column) Then Return False
             If row <> sh.ActiveR OrElse column <> sh.ActiveC Then
                 Dim e As New LeaveCellEventArgs(sh.ActiveR, sh.ActiveC, row, column)
+                Dim hadFocus As Boolean = ContainsFocus
                 RaiseEvent LeaveCell(Me, e)
                 If IsDisposed Then Return False
+                RefocusAfterDialog(hadFocus)
                 If e.Cancel Then
                     Invalidate()
                     Return False
@@ -510,14 +512,23 @@ Namespace FarPoint.Win.Spread
                 Return
             End If
             Dim args As New CellClickEventArgs(e.Button, row, column, hit = 2, hit = 3)
+            Dim hadFocus As Boolean = ContainsFocus
             RaiseEvent CellClick(Me, args)
-            If args.Cancel OrElse IsDisposed OrElse hit <> 1 Then Return
+            If IsDisposed Then Return
+            RefocusAfterDialog(hadFocus)
+            If args.Cancel OrElse hit <> 1 Then Return
             If UserMoveTo(row, column) AndAlso e.Button = MouseButtons.Left AndAlso TypeOf sh.CellTypeOf(row, column) Is ButtonCellType Then
                 RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(row, column))
             End If
         End Sub
 
         ' ---------------------------------------------------------------- focus
+
+        ' A modal dialog or message box that an event handler showed leaves the form with no focus
+        ' when it closes (no window manager gives it back): the focus comes back into the grid.
+        Private Sub RefocusAfterDialog(ByVal hadFocus As Boolean)
+            If hadFocus AndAlso FindForm() IsNot Nothing AndAlso Not FindForm().ContainsFocus Then FocusInside()
+        End Sub
 
         ' The focus stays on a child: the open editor, else a key sink (Mono gives a container's
         ' focus back to its last active child, so the grid itself cannot keep it).
