@@ -17,8 +17,8 @@ Public Class frmInputMoto
     ''' </summary>
     Public gChangeItemF As Integer '変更チェック。データに変更があった場合１
     ''' <summary>
-    ''' Form-wide rather than per row. Set when column 1 changes and consumed by the first row that
-    ''' clears its dependent codes.
+    ''' Form-wide rather than per row. Set when column 1 changes and consumed when that cell is
+    ''' left, or at save by the first flagged row that clears its dependent codes.
     ''' </summary>
     Public gChangeKamokuCodeF As Integer '科目コードの変更チェック。科目コードに変更があった場合１
     Public gChangeZeikubunCodeF As Integer
@@ -2072,9 +2072,9 @@ Public Class frmInputMoto
                     sprdTekiyou.Cells(e.Row, 9).Value = "" '消費税区分
                     sprdTekiyou.Cells(e.Row, 10).Value = "" '摘要コード
 
-                    gChangeKamokuCodeF = 0
-
                 End If
+
+                gChangeKamokuCodeF = 0
 
             End If
 
