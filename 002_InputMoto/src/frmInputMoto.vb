@@ -17,8 +17,8 @@ Public Class frmInputMoto
     ''' </summary>
     Public gChangeItemF As Integer '変更チェック。データに変更があった場合１
     ''' <summary>
-    ''' Form-wide rather than per row. Set when column 1 changes and consumed by the first row that
-    ''' clears its dependent codes.
+    ''' Form-wide rather than per row. Set when column 1 changes and consumed when that cell is
+    ''' left, or at save by the first flagged row that clears its dependent codes.
     ''' </summary>
     Public gChangeKamokuCodeF As Integer '科目コードの変更チェック。科目コードに変更があった場合１
     Public gChangeZeikubunCodeF As Integer
@@ -1230,7 +1230,7 @@ Public Class frmInputMoto
         day1 = DateAdd(DateInterval.Year, 1, kibi)
         lastDay = DateAdd(DateInterval.Day, -1, kibi)
 
-        txtSyuuryouTukihi.Text = Format(Month(lastDay), "00") & "/" & Format(Day(lastDay), "00")
+        txtSyuuryouTukihi.Text = Format(Month(lastDay), "00") & "/" & Format(DateAndTime.Day(lastDay), "00")
 
         txtSNo.Text = "1"
 
@@ -1291,8 +1291,10 @@ Public Class frmInputMoto
 
         rc = fnSaveData()
 
-        gChangeItemF = 0
-        gChangeKamokuCodeF = 0
+        If rc = 0 Then
+            gChangeItemF = 0
+            gChangeKamokuCodeF = 0
+        End If
 
     End Sub
 
@@ -1323,6 +1325,7 @@ Public Class frmInputMoto
 
         '相手先コンボをクリア
         cmbAiteCD.Items.Clear()
+        cmbAiteCD.Text = ""
 
         '伝票日付 YYYYMMDD
         strNen = Format(CInt(lblNen.Text), "0000") & Format(commonApp.objKaiinn.Kisyunbi, "0000")
@@ -1836,11 +1839,11 @@ Public Class frmInputMoto
 
         sh = sprdMoto.Sheets(0)
 
-        If e.KeyCode = Microsoft.VisualBasic.vbKeyReturn And e.Shift = False Then
+        If e.KeyCode = Keys.Return And e.Shift = False Then
 
             Exit Sub
 
-        ElseIf e.KeyCode = Microsoft.VisualBasic.vbKeyReturn And e.Shift = True Then
+        ElseIf e.KeyCode = Keys.Return And e.Shift = True Then
 
             sbSetActiveCell(sh, sh.ActiveRowIndex, sh.ActiveColumnIndex, sh.ActiveRowIndex + 1, 0, ColorTranslator.FromOle(RGB(249, 255, 227)))
 
@@ -1849,7 +1852,7 @@ Public Class frmInputMoto
         sh.Cells(sh.ActiveRowIndex, 14).Value = 1
 
         ' Backspace in 摘要 drops the codes that came with the selected 摘要.
-        If sh.ActiveColumnIndex = 5 And e.KeyCode = Microsoft.VisualBasic.vbKeyBack Then
+        If sh.ActiveColumnIndex = 5 And e.KeyCode = Keys.Back Then
             sh.Cells(sh.ActiveRowIndex, 10).Value = ""
             sh.Cells(sh.ActiveRowIndex, 6).Value = ""
             sh.Cells(sh.ActiveRowIndex, 8).Value = ""
@@ -2069,9 +2072,9 @@ Public Class frmInputMoto
                     sprdTekiyou.Cells(e.Row, 9).Value = "" '消費税区分
                     sprdTekiyou.Cells(e.Row, 10).Value = "" '摘要コード
 
-                    gChangeKamokuCodeF = 0
-
                 End If
+
+                gChangeKamokuCodeF = 0
 
             End If
 
