@@ -5,6 +5,7 @@
  * by handing on to Debian's jlha (jlha-utils), so the archives are real LZH.  "\" and "/" are both taken as
  * path separators.  jlha's output is copied into buffer.  Returns 0 on success, non-zero on any failure.
  * jlha always exits with 0, so a run counts as failed when it wrote anything to stderr or nothing to stdout.
+ * jlha keeps the archive it updates as <arc>.bak (the extension replaced); that copy is removed again.
  * Build: gcc -shared -fPIC -O2 -o bin/UNLHA32.DLL stubs/unlha32/unlha32.c */
 #define _GNU_SOURCE
 #include <stdio.h>
@@ -88,8 +89,8 @@ static int run(char **argv, const char *dir, char *buffer, int size)
 int Unlha(int hwnd, char *command, char *buffer, int size)
 {
     char *copy, *words[MAXARGS], *cmd = NULL, *arc = NULL, *files[MAXARGS], *dir = NULL;
-    char *argv[MAXARGS + 4], opts[8192], absarc[8192];
-    int n, i, nfiles = 0, ret = 1, argc = 0;
+    char *argv[MAXARGS + 4], opts[8192], absarc[8192], bak[8200], *dot;
+    int n, i, nfiles = 0, ret = 1, argc = 0, had;
     (void)hwnd;
     if (buffer && size > 0) buffer[0] = '\0';
     if (!command || !(copy = strdup(command))) return 1;
@@ -110,11 +111,17 @@ int Unlha(int hwnd, char *command, char *buffer, int size)
         if (arc[0] == '/') snprintf(absarc, sizeof absarc, "%s", arc);
         else if (!getcwd(opts, sizeof opts)) goto done;
         else snprintf(absarc, sizeof absarc, "%s/%s", opts, arc);
+        snprintf(bak, sizeof bak, "%s", absarc);
+        if ((dot = strrchr(bak, '.')) && !strchr(dot, '/')) *dot = '\0';
+        strcat(bak, ".bak");
         for (i = 0; i < nfiles; i++) {
             char *name = strrchr(files[i], '/'), *fdir = NULL;
             if (name) { *name++ = '\0'; fdir = files[i][0] ? files[i] : "/"; } else name = files[i];
             argv[0] = "jlha"; argv[1] = "a"; argv[2] = absarc; argv[3] = name; argv[4] = NULL;
-            if ((ret = run(argv, fdir, buffer, size)) != 0) goto done;
+            had = access(absarc, F_OK) == 0;
+            ret = run(argv, fdir, buffer, size);
+            if (had && ret == 0) unlink(bak);          /* on failure it may be the only good copy */
+            if (ret != 0) goto done;
         }
     } else if (*cmd == 'e' || *cmd == 'E') {
         /* x with f (overwrite) and i (ignore stored paths) into w=<dir>; *.* or * means every member. */
