@@ -26,7 +26,8 @@ Public Module Host
             Dim err = p.StandardError.ReadToEndAsync()
             Dim out = p.StandardOutput.ReadToEndAsync()
             If Not p.WaitForExit(120000) Then p.Kill() : p.WaitForExit()
-            Assert.True(p.ExitCode = 0, "exit " & p.ExitCode & vbLf & out.Result & err.Result)
+            Task.WaitAll({out, err}, 10000) ' a program the job started may still hold the pipes
+            Assert.True(p.ExitCode = 0, "exit " & p.ExitCode & vbLf & If(out.IsCompleted, out.Result, "") & If(err.IsCompleted, err.Result, ""))
         End Using
         Return True
     End Function
