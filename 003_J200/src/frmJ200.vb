@@ -768,12 +768,10 @@ Public Class frmJ200
                         Sp_Kamoku.Cells(Sp_Kamoku.RowCount - 1, 0, Sp_Kamoku.RowCount - 1, 5).Locked = True
                     End If
                     '開業費
-                    If objKaiinn.Div = 0 And _
+                    If objKaiinn.Div = 0 And ( _
                         NCK(rec("MKAMOKU_CD").ToString, "0") = "5501" Or _
                         NCK(rec("MKAMOKU_CD").ToString, "0") = "5502" Or _
-                        NCK(rec("MKAMOKU_CD").ToString, "0") = "5504" Then
-                        ' Reached for 5501 only when Div is 0, but for 5502 and 5504 under any
-                        ' Div, because And binds tighter than Or in this condition.
+                        NCK(rec("MKAMOKU_CD").ToString, "0") = "5504") Then
                         Sp_Kamoku.Cells(Sp_Kamoku.RowCount - 1, 0, Sp_Kamoku.RowCount - 1, 5).Locked = True
                     End If
                 End If

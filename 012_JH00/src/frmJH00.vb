@@ -654,6 +654,7 @@ Public Class frmJH00
         lblKisyuzanTitle.Text = ""
         lblKisyuzanKei.Text = ""
         sprdAitesaki.Sheets(0).RowCount = 0
+        gChangeItemF = 0
         cmbKamokuCD.SelectedIndex = -1
         txtSNo.Enabled = False
         sprdAitesaki.Enabled = False
