@@ -13,10 +13,11 @@ Public Module Host
     Public ReadOnly Folder As String = Path.GetDirectoryName(Exe)
 
     ' In the test runner: runs the calling test in a child process, fails with its output if it failed, and returns
-    ' True so that the caller returns. In the child: returns False, so that the caller runs the job.
-    Public Function RanInProgramFolder(test As Object, <CallerMemberName> Optional name As String = Nothing) As Boolean
+    ' True so that the caller returns. In the child: returns False, so that the caller runs the job. A program's
+    ' argument (arg) comes first on the child's command line, where the program reads it (GetCommandLineArgs()(1)).
+    Public Function RanInProgramFolder(test As Object, Optional arg As String = Nothing, <CallerMemberName> Optional name As String = Nothing) As Boolean
         If Environment.GetEnvironmentVariable("AOIRO5_TEST") IsNot Nothing Then Return False
-        Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & test.GetType().FullName & " " & name) With {
+        Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & If(arg Is Nothing, "", arg & " ") & test.GetType().FullName & " " & name) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .WorkingDirectory = Folder}
         psi.EnvironmentVariables("AOIRO5_TEST") = "1"
         psi.EnvironmentVariables("LANG") = "ja_JP.UTF-8"
@@ -30,15 +31,15 @@ Public Module Host
         Return True
     End Function
 
-    ' The child: Aoiro5.Tests.exe <test class> <test method>
+    ' The child: Aoiro5.Tests.exe [<program's argument>] <test class> <test method>
     <STAThread>
     Public Function Main(args As String()) As Integer
         Dim seed = Path.Combine(Folder, "seed", "aoiro5_h.mdb")
         If File.Exists(seed) Then File.Copy(seed, Path.Combine(Folder, "aoiro5_h.mdb"), True)
-        Dim t = GetType(Host).Assembly.GetType(args(0))
+        Dim t = GetType(Host).Assembly.GetType(args(args.Length - 2))
         Dialogs.Start()
         Try
-            t.GetMethod(args(1)).Invoke(Activator.CreateInstance(t), Nothing)
+            t.GetMethod(args(args.Length - 1)).Invoke(Activator.CreateInstance(t), Nothing)
             Return 0
         Catch ex As TargetInvocationException
             Console.WriteLine(ex.InnerException.ToString())
@@ -93,7 +94,8 @@ Public Module Dialogs
                     Messages.Add(CStr(Field(f, "msgbox_text")))
                     Dim answer = If(Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is DialogResult, Answers.Dequeue(), Nothing)
                     Dim buttons = CType(Field(f, "buttons"), Button())
-                    Dim pick = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (answer Is Nothing OrElse b.DialogResult = CType(answer, DialogResult)))
+                    ' Mono's buttons do not all carry their result (its No button says Cancel): the text names it.
+                    Dim pick = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (answer Is Nothing OrElse b.Text = answer.ToString()))
                     pick.PerformClick()
                 Case "DialogForm"
                     Dim dialog = Field(f, "owner")
