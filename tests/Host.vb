@@ -95,7 +95,8 @@ Public Module Dialogs
                     Messages.Add(CStr(Field(f, "msgbox_text")))
                     Dim answer = If(Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is DialogResult, Answers.Dequeue(), Nothing)
                     Dim buttons = CType(Field(f, "buttons"), Button())
-                    Dim pick = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (answer Is Nothing OrElse b.DialogResult = CType(answer, DialogResult)))
+                    ' Mono's buttons do not all carry their result (its No button says Cancel): the text names it.
+                    Dim pick = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (answer Is Nothing OrElse b.Text = answer.ToString()))
                     pick.PerformClick()
                 Case "DialogForm"
                     Dim dialog = Field(f, "owner")
