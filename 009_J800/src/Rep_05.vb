@@ -65,23 +65,6 @@ Public Class Rep_05
         Return s
     End Function
 
-    ''' <summary>Text cut or padded to a print width, a full-width character taking two columns; right-aligned when asked.</summary>
-    Private Shared Function Col(ByVal s As String, ByVal width As Integer, Optional ByVal right As Boolean = False) As String
-        Dim sjis As System.Text.Encoding = System.Text.Encoding.GetEncoding(932)
-        s = If(s, "")
-        Do While sjis.GetByteCount(s) > width
-            s = s.Substring(0, s.Length - 1)
-        Loop
-        If right Then Return Space(width - sjis.GetByteCount(s)) & s
-        Return s & Space(width - sjis.GetByteCount(s))
-    End Function
-
-    ''' <summary>An amount right-aligned in 12 columns with thousands separators; NULL prints blank.</summary>
-    Private Shared Function Amt(ByVal v As Object) As String
-        If IsDBNull(v) Then Return Space(12)
-        Return Format(CDec(v), "#,##0").PadLeft(12)
-    End Function
-
     Public Sub Dispose()
         mDocument.Pages.Clear()
     End Sub

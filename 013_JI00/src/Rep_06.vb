@@ -99,21 +99,6 @@ Public Class Rep_06
         End Select
     End Function
 
-    ''' <summary>Text cut or padded to a print width: a full-width character takes two columns.</summary>
-    Private Shared Function Col(ByVal s As String, ByVal width As Integer) As String
-        Dim sjis As System.Text.Encoding = System.Text.Encoding.GetEncoding(932)
-        Do While sjis.GetByteCount(s) > width
-            s = s.Substring(0, s.Length - 1)
-        Loop
-        Return s & Space(width - sjis.GetByteCount(s))
-    End Function
-
-    ''' <summary>An amount right-aligned in 12 columns with thousands separators; NULL (and 0 when asked) prints blank.</summary>
-    Private Shared Function Amt(ByVal v As Object, ByVal blankZero As Boolean) As String
-        If IsDBNull(v) OrElse (blankZero AndAlso CDec(v) = 0) Then Return Space(12)
-        Return Format(CDec(v), "#,##0").PadLeft(12)
-    End Function
-
     Public Sub Dispose()
         mDocument.Pages.Clear()
     End Sub
