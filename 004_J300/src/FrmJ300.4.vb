@@ -126,7 +126,7 @@ Partial Public Class FrmJ300
             strSQL = strSQL & curKingaku & ","                      '伝票金額
             ' The text is cut to 20 characters before VC2, so anything VC2 adds is not counted in
             ' that limit.
-            strSQL = strSQL & VC2(Left(NCK(sv.Cells(intRow, 7).Value, ""), 20)) & ","           '摘要
+            strSQL = strSQL & VC2(Strings.Left(NCK(sv.Cells(intRow, 7).Value, ""), 20)) & ","           '摘要
             strSQL = strSQL & CInt(NCK(sv.Cells(intRow, 8).Value, "0")) & ","            '伝票対象区分
             strSQL = strSQL & CInt(NCK(sv.Cells(intRow, 9).Value, "0")) & ","            '相手先CODE
             strSQL = strSQL & CInt(NCK(sv.Cells(intRow, 10).Value, "0")) & ","            '税区分CODE
@@ -330,7 +330,7 @@ Partial Public Class FrmJ300
                 strSQL = strSQL & strKamoku & ","                       '貸方補助CODE
 
                 strSQL = strSQL & curKingaku & ","                      '伝票金額
-                strSQL = strSQL & VC2(Left(NCK(sv.Cells(intRow, 7).Value, ""), 20)) & ","           '摘要
+                strSQL = strSQL & VC2(Strings.Left(NCK(sv.Cells(intRow, 7).Value, ""), 20)) & ","           '摘要
                 strSQL = strSQL & CInt(NCK(sv.Cells(intRow, 8).Value, "0")) & ","            '伝票対象区分
                 strSQL = strSQL & CInt(NCK(sv.Cells(intRow, 9).Value, "0")) & ","            '相手先CODE
                 strSQL = strSQL & CInt(NCK(sv.Cells(intRow, 10).Value, "0")) & ","            '税区分CODE
