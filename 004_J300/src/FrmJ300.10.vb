@@ -315,7 +315,7 @@ Partial Public Class FrmJ300
 
     Private Sub cmdPrintFurikae_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrintFurikae.Click
         Dim objZikkoub As New FarPoint.Win.BevelBorder(FarPoint.Win.BevelBorderType.Lowered)
-        Dim strGenngou(3) As String
+        Dim strGenngou(4) As String
         Dim prn As FarPoint.Win.Spread.PrintInfo
         Dim pdlg As PrintPreviewDialog
         Dim datBefore As DateTime
@@ -336,6 +336,7 @@ Partial Public Class FrmJ300
         strGenngou(1) = "大正"
         strGenngou(2) = "昭和"
         strGenngou(3) = "平成"
+        strGenngou(4) = "令和"
 
         arrGenngou = strGenngou
         ' lblNen.Text is converted to Integer implicitly and must hold a western year for the
@@ -390,7 +391,7 @@ Partial Public Class FrmJ300
         ' Set the page header.
         prn.Header = "/r/p // /pc/n"
         ' JapaneseCalendar.GetEra numbers eras from 1 for 明治, so era minus 1 indexes strGenngou,
-        ' which holds eras 1 to 4. For example, lblNen 1990 gives era 4 and GetYear 2, so the
+        ' which holds eras 1 to 5. For example, lblNen 1990 gives era 4 and GetYear 2, so the
         ' heading reads 平成2年.
         prn.Header = prn.Header & "/c/fz" & Chr(34) & "14" & Chr(34) & "振替伝票  (" & arrGenngou(intMatsuGen - 1) & calBefore.GetYear(datBefore) & "年)" & "/n" & "/n" & "/n"
 
@@ -643,7 +644,7 @@ Partial Public Class FrmJ300
         SetFurikaeObj(e.Row, furikaeRowOld)
         If e.Row <> e.NewRow Then
             '行が変わった
-            rc = fnCheckFurikaeRow2(0, furikaeRowOld)
+            rc = fnCheckFurikaeRow2(e.Row, furikaeRowOld)
 
             If rc = -1 Then
                 '入力した行を赤字にする

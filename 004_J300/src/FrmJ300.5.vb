@@ -362,7 +362,7 @@ Partial Public Class FrmJ300
                     wkstrChouboMeisyou = common.NCK(sprd1.Cells(j, 8).Value, "")
                     wkstrKanjo = common.NCK(sprd1.Cells(j, 2).Value, "")
                     If wkstrKanjo = "" Then
-                        wkstrKashikari = "98"
+                        wkstrKanjo = "98"
                     End If
                     wkstrTekiyou = common.NCK(sprd1.Cells(j, 3).Value, "")
                     wkdecKingaku = common.NCK(sprd1.Cells(j, 1).Value, "0")

@@ -633,11 +633,12 @@ Partial Public Class FrmJ300
         '科目マスタを参照
         intRet = commonApp.fnApp_GetKamokuInfo_Not_Oyakamoku(commonApp.objKaiinn.KaiinnNo, commonApp.objKaiinn.KaiinnSno, CStr(KamokuCode))
 
+        Dim sv As SheetView = If(TabControl1.SelectedIndex = 0, sprdNikkei, sprdFurikae).Sheets(0)
         If intRet <> 0 Then
             MessageBox.Show("科目コードが存在しません", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            sprdFurikae.Sheets(0).Cells(sprdFurikae.Sheets(0).ActiveRowIndex, sprdFurikae.Sheets(0).ActiveColumnIndex + 1).Value = ""    '科目名称を消去
+            sv.Cells(sv.ActiveRowIndex, sv.ActiveColumnIndex + 1).Value = ""    '科目名称を消去
         Else
-            sprdFurikae.Sheets(0).Cells(sprdFurikae.Sheets(0).ActiveRowIndex, sprdFurikae.Sheets(0).ActiveColumnIndex + 1).Value = commonApp.objKamoku.Kamoku_Name    '科目名称をセット
+            sv.Cells(sv.ActiveRowIndex, sv.ActiveColumnIndex + 1).Value = commonApp.objKamoku.Kamoku_Name    '科目名称をセット
             J300_common.fMain.gChangeItemF = 1
             J300_common.fMain.gChangeKamokuCodeF = 1
 
