@@ -477,6 +477,7 @@ Partial Public Class FrmJ300
 
         ElseIf fnReturn = 1 Then
             lblKajiSyouhiMeisai.Text = "0"
+            txtKajiSyouhi.Text = ""
             gAccessStatus = 0
         End If
 
