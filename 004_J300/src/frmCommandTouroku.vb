@@ -201,9 +201,9 @@ Public Class frmCommandTouroku
         ' For example, shortcut column 6 (摘要コード) goes to main column 12, and 9 goes to 10. The
         ' partner name in column 8 is not copied.
         bSheet.Cells(bSheet.ActiveRowIndex, 2).Value = aSheet.Cells(aSheet.ActiveRowIndex, 0).Value
-        bSheet.Cells(bSheet.ActiveRowIndex, 3).Value = aSheet.Cells(aSheet.ActiveRowIndex, 1).Value
+        bSheet.Cells(bSheet.ActiveRowIndex, 3).Value = IIf(Strings.Right(aSheet.Cells(aSheet.ActiveRowIndex, 1).Value, 2) = "00", Strings.Left(aSheet.Cells(aSheet.ActiveRowIndex, 1).Value, 2), aSheet.Cells(aSheet.ActiveRowIndex, 1).Value)
         bSheet.Cells(bSheet.ActiveRowIndex, 4).Value = aSheet.Cells(aSheet.ActiveRowIndex, 2).Value
-        bSheet.Cells(bSheet.ActiveRowIndex, 5).Value = aSheet.Cells(aSheet.ActiveRowIndex, 3).Value
+        bSheet.Cells(bSheet.ActiveRowIndex, 5).Value = IIf(Strings.Right(aSheet.Cells(aSheet.ActiveRowIndex, 3).Value, 2) = "00", Strings.Left(aSheet.Cells(aSheet.ActiveRowIndex, 3).Value, 2), aSheet.Cells(aSheet.ActiveRowIndex, 3).Value)
         bSheet.Cells(bSheet.ActiveRowIndex, 6).Value = aSheet.Cells(aSheet.ActiveRowIndex, 4).Value
         bSheet.Cells(bSheet.ActiveRowIndex, 7).Value = aSheet.Cells(aSheet.ActiveRowIndex, 5).Value
         bSheet.Cells(bSheet.ActiveRowIndex, 12).Value = aSheet.Cells(aSheet.ActiveRowIndex, 6).Value
@@ -213,7 +213,7 @@ Public Class frmCommandTouroku
         bSheet.Cells(bSheet.ActiveRowIndex, 8).Value = "0"
         bSheet.Cells(bSheet.ActiveRowIndex, 13).Value = 1
         fMain.gChangeItemF = 1
-        fMain.gChangeKamokuCodeF = 1
+        fMain.gChangeKamokuCodeF = 0
 
         Me.Dispose()
     End Sub
