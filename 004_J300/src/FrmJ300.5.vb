@@ -504,7 +504,7 @@ Partial Public Class FrmJ300
                     ' combo index, combo text and 99999 in columns 10-12.
                     sprd2.Cells(i, 7).Value = wkstrKubunNm
                     sprd2.Cells(i, 8).Value = "1"
-                    sprd2.Cells(i, 9).Value = wkstrKanNm
+                    sprd2.Cells(i, 9).Value = ""
                     sprd2.Cells(i, 10).Value = wkstrMeisaiCode
                     sprd2.Cells(i, 11).Value = wkstrUriNm
                     sprd2.Cells(i, 12).Value = wkstrTanaNm
@@ -523,7 +523,7 @@ Partial Public Class FrmJ300
                 sprd2.Cells(sprd2.RowCount - 2, 6).Value = wkstrTekiyou
                 sprd2.Cells(sprd2.RowCount - 2, 7).Value = wkstrKubunNm
                 sprd2.Cells(sprd2.RowCount - 2, 8).Value = "1"
-                sprd2.Cells(sprd2.RowCount - 2, 9).Value = wkstrKanNm
+                sprd2.Cells(sprd2.RowCount - 2, 9).Value = ""
                 sprd2.Cells(sprd2.RowCount - 2, 10).Value = wkstrMeisaiCode
                 sprd2.Cells(sprd2.RowCount - 2, 11).Value = wkstrUriNm
                 sprd2.Cells(sprd2.RowCount - 2, 12).Value = wkstrTanaNm
