@@ -41,57 +41,22 @@ Friend Class frmTekiyou_Moto
     End Function
 
     ''' <summary>
-    ''' Fills sprdAite with the partners of the account. Returns 0 with rows, 1 with none, -1 on
-    ''' error. With Div 1, 56xx and 35xx are looked up under 55xx, as KamokuCheck does.
+    ''' Fills sprdAite with the partners of the account (commonApp.fnApp_CreateAiteTable, which
+    ''' looks 56xx and 35xx up under 55xx for Div 1). Returns 0 with rows, 1 with none, -1 on error.
     ''' </summary>
     Function fnSetAitesakiList(ByVal AiteAriCD As String) As Integer
-        Dim objCMD As OleDb.OleDbCommand
-        Dim objCON As New OleDb.OleDbConnection
-        Dim SQLSTR As String
-        Dim KamokuCDParam As String = Nothing
-        Dim objREAD As OleDb.OleDbDataReader
+        Dim tbAite As DataTable = Nothing
+        Dim ret As Integer = commonApp.fnApp_CreateAiteTable(fMain.lblKaiinnNo.Text, fMain.txtSNo.Text, AiteAriCD, tbAite)
 
         With sprdAite.Sheets(0)
             .RowCount = 0
-            objCON.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\aoiro5_h.mdb"
-
-            SQLSTR = "Select AITESAKI_CD,AITESAKI_NAME From MST_AITESAKI"
-            SQLSTR = SQLSTR & " Where KAIINN_NO = ? And KAIINN_SNO = ?"
-            If commonApp.objKaiinn.Div = 1 And (Strings.Left(AiteAriCD, 2) = "56" Or Strings.Left(AiteAriCD, 2) = "35") Then
-                If Strings.Right(AiteAriCD, 2) = "00" Then
-                    SQLSTR = SQLSTR & " And (KAMOKU_CD >= 5500 and KAMOKU_CD <= 5599)"
-                Else
-                    SQLSTR = SQLSTR & " And KAMOKU_CD = ?"
-                    KamokuCDParam = "55" & Strings.Right(AiteAriCD, 2)
-                End If
-            Else
-                SQLSTR = SQLSTR & " And KAMOKU_CD = ?"
-                KamokuCDParam = AiteAriCD
-            End If
-            SQLSTR = SQLSTR & " Order by AITESAKI_CD"
-
-            Try
-                objCON.Open()
-                objCMD = New OleDb.OleDbCommand(SQLSTR, objCON)
-                objCMD.Parameters.AddWithValue("?", CDbl(fMain.lblKaiinnNo.Text))
-                objCMD.Parameters.AddWithValue("?", CDbl(fMain.txtSNo.Text))
-                If KamokuCDParam IsNot Nothing Then
-                    objCMD.Parameters.AddWithValue("?", CInt(KamokuCDParam))
-                End If
-                objREAD = objCMD.ExecuteReader
-                Do While objREAD.Read
-                    .RowCount = .RowCount + 1
-                    .Cells(.RowCount - 1, 0).Value = objREAD.Item("AITESAKI_CD").ToString
-                    .Cells(.RowCount - 1, 1).Value = objREAD.Item("AITESAKI_NAME").ToString
-                Loop
-                objCON.Close()
-            Catch ex As Exception
-                If objCON.State = ConnectionState.Open Then objCON.Close()
-                Return -1
-            End Try
-
-            Return If(.RowCount = 0, 1, 0)
+            For Each row As DataRow In tbAite.Rows
+                .RowCount = .RowCount + 1
+                .Cells(.RowCount - 1, 0).Value = row("AITESAKI_CD").ToString
+                .Cells(.RowCount - 1, 1).Value = row("AITESAKI_NAME").ToString
+            Next
         End With
+        Return ret
     End Function
 
     ''' <summary>
