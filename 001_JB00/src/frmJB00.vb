@@ -167,7 +167,12 @@ Public Class frmJB00
 		Me.Cursor = Cursors.Default
 
 		'ファイルのコピー  上書き「する」
-		FileCopy(Application.StartupPath & "\" & Filename, SaveFileDialog1.FileName)
+		Try
+			FileCopy(Application.StartupPath & "\" & Filename, SaveFileDialog1.FileName)
+		Catch ex As Exception
+			MessageBox.Show(ex.Message, DEF_SYSNAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+			Exit Sub
+		End Try
 
 		MessageBox.Show("作成が完了しました", DEF_SYSNAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 		Call Me.Close()
