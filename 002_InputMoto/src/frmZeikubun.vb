@@ -171,6 +171,7 @@ Public Class frmZeikubun
                 cm.ExecuteNonQuery()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                cnDB.Close()
                 Return -1
             End Try
 
@@ -209,6 +210,7 @@ DOREAD:
                 ' lookup.
                 ret = fnchkBothAitesaki(objKaiinn.KaiinnNo, objKaiinn.KaiinnSno, tmpKariMKamokuCD, tmpKasiMKamokuCD, tmpKamokuCD)
                 If ret <> 1 Then
+                    cnDB.Close()
                     Return -1
                 End If
 
@@ -216,6 +218,7 @@ DOREAD:
                 ret = fnSelectAiteByAiteCD(tmpKamokuCD, tmpAitesakiCD, TekiyouName)
                 ' A partner that is not found (1) aborts the save the same way as an error (-1).
                 If ret <> 0 Then
+                    cnDB.Close()
                     Return -1
                 End If
             Else
@@ -246,6 +249,7 @@ DOREAD:
                 cm.ExecuteNonQuery()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                cnDB.Close()
                 Return -1
             End Try
 NEXTREC:
@@ -309,10 +313,12 @@ NEXTTEKI:
                 DataMode = DataMode + 1
             End While
             If DataMode = 0 Then
+                cnDB.Close()
                 Return 1
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             If cnDB.State = ConnectionState.Open Then
                 cnDB.Close()
             End If
@@ -396,6 +402,7 @@ NEXTTEKI:
         If ret = -1 Then
             MessageBox.Show("データエラー", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             tran.Rollback()
+            cn.Close()
             Me.Cursor = Cursors.Default
             Exit Sub
         ElseIf ret = 1 Then
