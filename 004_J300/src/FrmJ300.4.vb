@@ -295,9 +295,9 @@ Partial Public Class FrmJ300
                 strSQL = strSQL & "?,"                                      '伝票月
                 strSQL = strSQL & "?,"                                      '伝票日
                 strSQL = strSQL & "?,"                                      '伝票日付
-                ' The sequence is the grid row index starting at 0, with gaps where zero-amount
+                ' The sequence is the grid row index plus one, with gaps where zero-amount
                 ' rows were skipped.
-                strSQL = strSQL & intRow & ","                          '年月日順序CODE
+                strSQL = strSQL & intRow + 1 & ","                          '年月日順序CODE
 
                 Dim strKamoku As String
                 Dim strHojyo As String
@@ -355,7 +355,6 @@ Partial Public Class FrmJ300
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            ret = MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Question)
             fnDataInsUp = -1                             'リターンコード(ｴﾗｰ)
             tran.Rollback()
             If cn.State = ConnectionState.Open Then
@@ -422,8 +421,6 @@ Partial Public Class FrmJ300
             dr = cm.ExecuteReader()
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", _
-                            MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             If cn.State = ConnectionState.Open Then
