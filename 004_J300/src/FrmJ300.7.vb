@@ -541,6 +541,7 @@ Partial Public Class FrmJ300
             ret = fnSetZeikubun()
             If ret <> 0 Then
                 MessageBox.Show("税区分マスタがありません。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                fnSetNikkeihyouKamoku = -1
                 Exit Function
             End If
 
@@ -619,7 +620,7 @@ Partial Public Class FrmJ300
                     sheetView.RowHeader.Rows(sheetView.RowCount - 1).Label = "入金合計"
                     sheetView.RowHeader.Rows(sheetView.RowCount - 1).ForeColor = Color.Orange
                     sheetView.Cells(sheetView.RowCount - 1, 0, sheetView.RowCount - 1, 4).Locked = True
-                    sheetView.Cells(sheetView.RowCount - 1, 7).Value = "1"
+                    sheetView.Cells(sheetView.RowCount - 1, 14).Value = "1"
                     ' glInpRow and glOutRow, set here, split sprdNikkei into rows 0 to glInpRow-1
                     ' for received items and glInpRow+1 to glOutRow-1 for paid items. fnSetNikkei
                     ' relies on this split, so this method must run before it.
