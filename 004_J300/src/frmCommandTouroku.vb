@@ -85,11 +85,12 @@ Public Class frmCommandTouroku
         sSql = sSql & " And KAIINN_SNO = ?"
         sSql = sSql & " And COMMAND = ?"
 
-        MyOleDbConnection.Open()
-        ' The delete runs inside a transaction so that a failure can be rolled back.
-        Dim MyOleDbTransaction As System.Data.OleDb.OleDbTransaction = MyOleDbConnection.BeginTransaction
+        Dim MyOleDbTransaction As System.Data.OleDb.OleDbTransaction = Nothing
         Dim MyOleDbCommand As System.Data.OleDb.OleDbCommand
         Try
+            MyOleDbConnection.Open()
+            ' The delete runs inside a transaction so that a failure can be rolled back.
+            MyOleDbTransaction = MyOleDbConnection.BeginTransaction
             MyOleDbCommand = New System.Data.OleDb.OleDbCommand(sSql, MyOleDbConnection)
             MyOleDbCommand.Parameters.AddWithValue("@KAIINN_NO", objKaiinn.KaiinnNo)
             MyOleDbCommand.Parameters.AddWithValue("@KAIINN_SNO", objKaiinn.KaiinnSno)
@@ -101,8 +102,9 @@ Public Class frmCommandTouroku
             MyOleDbTransaction.Commit()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            rtn = MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Question)
-            MyOleDbTransaction.Rollback()
+            If MyOleDbTransaction IsNot Nothing Then
+                MyOleDbTransaction.Rollback()
+            End If
             If MyOleDbConnection.State = ConnectionState.Open Then
                 MyOleDbConnection.Close()
             End If
