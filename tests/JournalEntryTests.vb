@@ -140,15 +140,16 @@ Public Class JournalEntryTests
         Assert.Equal("20260416", Convert.ToString(Scalar("SELECT GROUP_CONCAT(DENPYO_DATE) FROM DAT_SIWAKE")))
     End Sub
 
-    ' コマンド登録 stores the active slip's accounts, description and tax class under its command; the command typed
-    ' into a new slip fills it, and picked from コマンド一覧 it fills one with the codes as typed ones, so switching to
-    ' the day book and back adds no second entry.
+    ' コマンド登録 stores the active slip's accounts, description and tax class under its command, beside another
+    ' member's same command; the command typed into a new slip fills it, and picked from コマンド一覧 it fills one with
+    ' the codes as typed ones, so switching to the day book and back adds no second entry.
     <Fact>
     Public Sub CommandRegisteredAndUsed()
         If RanInProgramFolder(Me, "1") Then Return
         Journal(20260415, 5900, 1100, 3000)
         Journal(20260416, 6100, 1100, 200)
         Execute("UPDATE DAT_SIWAKE SET DENPYO_TEKIYOU = 'tea(仕)', ZEI_KUBUN_CD = 2, TEKIYOU_CD = 99999")
+        Execute("INSERT INTO MST_SIWAKE_KEY VALUES (2, 1, 'tea', 8300, 1100, 'other', 0, 0, '', 0)")
         Dim form = Opened(commands:=True)
         ShowTab(form, 1)
         Dim grid = form.sprdFurikae, sh = grid.Sheets(0)
@@ -159,6 +160,7 @@ Public Class JournalEntryTests
             form.cmdCommandTouroku.PerformClick()
         Next
         Assert.Equal("bus 6100 1100 0 2|tea 5900 1100 0 2", Scalar("SELECT GROUP_CONCAT(COMMAND || ' ' || KARI_MKAMOKU_CD || ' ' || KASI_MKAMOKU_CD || ' ' || AITESAKI_CD || ' ' || ZEI_KUBUN_CD, '|') FROM (SELECT * FROM MST_SIWAKE_KEY WHERE KAIINN_NO = 1 AND KAIINN_SNO = 1 ORDER BY COMMAND)"))
+        Assert.Equal("tea 8300", Scalar("SELECT GROUP_CONCAT(COMMAND || ' ' || KARI_MKAMOKU_CD) FROM MST_SIWAKE_KEY WHERE KAIINN_NO = 2"))
         Dim r = sh.RowCount - 1
         sh.SetActiveCell(r, 0)
         TypeIn(grid, "0415")

@@ -199,8 +199,8 @@ Partial Public Class FrmJ300
 
         strSQL = strSQL & " FROM MST_SIWAKE_KEY"
 
-        strSQL = strSQL & " Where "
-        ' Existence is decided on COMMAND alone. The selected columns are not read.
+        strSQL = strSQL & " Where KAIINN_NO = ? And KAIINN_SNO = ? And "
+        ' Existence is decided on the member's COMMAND. The selected columns are not read.
         strSQL = strSQL & "COMMAND =" & VC2(furikaeRow.コマンド)
 
 
@@ -210,6 +210,8 @@ Partial Public Class FrmJ300
 
             'データ取得
             acd = New OleDbCommand(strSQL, dbcon)
+            acd.Parameters.AddWithValue("?", commonApp.objKaiinn.KaiinnNo)
+            acd.Parameters.AddWithValue("?", commonApp.objKaiinn.KaiinnSno)
 
             dr = acd.ExecuteReader
             If dr.Read Then

@@ -55,8 +55,6 @@ Partial Public Class FrmJ300
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-            Dim res As Integer = System.Windows.Forms.MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Question)
-
             tran.Rollback()
 
             If sqlCn.State = ConnectionState.Open Then
@@ -94,7 +92,9 @@ Partial Public Class FrmJ300
         sql = sql & "ZEI_KUBUN_CD=" & NCK(objFurikae.税区分コード.ToString, "") & ","
         sql = sql & "ZEI_KUBUN=" & VC2(objFurikae.税区分) & ","
         sql = sql & "TEKIYOU_CD=" & NCK(objFurikae.摘要コード.ToString, "")
-        sql = sql & " Where COMMAND=" & VC2(objFurikae.コマンド)
+        sql = sql & " Where KAIINN_NO=" & commonApp.objKaiinn.KaiinnNo
+        sql = sql & " And KAIINN_SNO=" & commonApp.objKaiinn.KaiinnSno
+        sql = sql & " And COMMAND=" & VC2(objFurikae.コマンド)
 
         If sqlCn.State = ConnectionState.Open Then
             sqlCn.Close()
@@ -110,8 +110,6 @@ Partial Public Class FrmJ300
 
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-
-            Dim res As Integer = System.Windows.Forms.MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Question)
 
             tran.Rollback()
             iRet = -1
@@ -291,6 +289,8 @@ Partial Public Class FrmJ300
 
             If sqlDR.Read = False Then
                 iRet = 1
+                sqlDR.Close()
+                sqlCn.Close()
                 Return iRet
             End If
 

@@ -1,6 +1,6 @@
 ' Stand-in for System.Data.OleDb.OleDbDataReader (the Microsoft Jet 4.0 OLE DB provider reached through
 ' System.Data.OleDb), reading an SQLite result through Mono.Data.Sqlite. Only the members the programs
-' call: Read and the columns by name (any case); NULL comes back as DBNull.Value.
+' call: Read, Close and the columns by name (any case); NULL comes back as DBNull.Value.
 Option Strict On
 
 Imports Mono.Data.Sqlite
@@ -28,7 +28,11 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        ' Called when the connection closes: the programs never close a reader themselves.
+        Public Sub Close()
+            Dispose()
+        End Sub
+
+        ' Called by Close, and when the connection closes.
         Friend Sub Dispose() Implements IDisposable.Dispose
             mReader.Dispose()
             mCommand.Dispose()
