@@ -167,6 +167,7 @@ Partial Public Class FrmJ300
                 If oConnection.State = ConnectionState.Open Then
                     oConnection.Close()
                 End If
+                e.Cancel = True
                 Exit Sub
             End If
 
@@ -177,6 +178,7 @@ Partial Public Class FrmJ300
                 'R/B中にエラー発生
                 trnsact.Rollback()
                 Cursor = Cursors.Default
+                e.Cancel = True
                 MessageBox.Show("保存できません。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 If oConnection.State = ConnectionState.Open Then
                     oConnection.Close()
@@ -533,7 +535,7 @@ Partial Public Class FrmJ300
 
         sprdNikkei.Sheets(0).Cells(sprdNikkei.Sheets(0).ActiveRowIndex, sprdNikkei.Sheets(0).ActiveColumnIndex).BackColor = ColorTranslator.FromOle(RGB(249, 255, 227))
 
-        sprdFurikae.Sheets(0).SetActiveCell(sprdFurikae.Sheets(0).RowCount, 0)
+        sprdFurikae.Sheets(0).SetActiveCell(sprdFurikae.Sheets(0).RowCount - 1, 0)
         sprdFurikae.Sheets(0).Cells(sprdFurikae.Sheets(0).ActiveRowIndex, sprdFurikae.Sheets(0).ActiveColumnIndex).BackColor = ColorTranslator.FromOle(RGB(249, 255, 227))
 
 
