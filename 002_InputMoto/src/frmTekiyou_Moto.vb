@@ -239,7 +239,7 @@ Friend Class frmTekiyou_Moto
 
         ' The row's text without the tax mark and the partner name that OK put after it.
         sTekiyou = NCK(sh.Cells(iRow, 5).Value, "")
-        If ZeiKubunCD <> "" And ZeiKubunCD <> "0" And Len(sTekiyou) >= 3 Then
+        If ZeiKubunCD <> "" And ZeiKubunCD <> "0" And Len(sTekiyou) >= 3 AndAlso Mid(sTekiyou, Len(sTekiyou) - 2, 1) = "(" AndAlso Strings.Right(sTekiyou, 1) = ")" Then
             sTekiyou = Strings.Left(sTekiyou, Len(sTekiyou) - 3)
         End If
         If pnlAitesaki.Visible And AiteCD <> "" And AiteCD <> "0" And sprdAite.Sheets(0).RowCount > 0 Then

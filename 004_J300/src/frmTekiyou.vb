@@ -75,8 +75,12 @@ Public Class frmTekiyou
         Dim iRtn As Integer
         Dim SiyoKamoku As Integer
 
-        ' The grid scan always uses sprdFurikae, whichever tab opened the dialog.
-        shiwakeSheet = fMain.sprdFurikae.Sheets(0)
+        ' The grid scan uses the grid of the tab that opened the dialog.
+        If fMain.TabControl1.SelectedIndex = 0 Then
+            shiwakeSheet = fMain.sprdNikkei.Sheets(0)
+        Else
+            shiwakeSheet = fMain.sprdFurikae.Sheets(0)
+        End If
         ' The database is aoiro5_h.mdb in the executable's folder. Every function here builds the
         ' same connection string.
         objCON.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & System.Windows.Forms.Application.StartupPath & "\aoiro5_h.mdb"
@@ -160,8 +164,8 @@ Public Class frmTekiyou
                 objREAD = objCMD.ExecuteReader
 
                 '仕訳を使用してるなら
-                If objREAD.Read Then
-                    ' Only the first matching row is tested. If its credit account gives nonzero,
+                Do While objREAD.Read
+                    ' Every matching row is tested. If each credit account gives nonzero,
                     ' the check continues with the grid.
                     iRtn = fnchkSyuusiKamoku(objKaiinn.KaiinnNo, objKaiinn.KaiinnSno, objREAD.Item("KASI_MKAMOKU_CD").ToString)
 
@@ -174,7 +178,7 @@ Public Class frmTekiyou
                         Exit Function
                     End If
 
-                End If
+                Loop
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -186,12 +190,22 @@ Public Class frmTekiyou
             End Try
         End If
 
+        If objCON.State = ConnectionState.Open Then
+            objCON.Close()
+        End If
+
         With shiwakeSheet
             For i = 0 To .RowCount - 1
 
-                KamokuCD1 = NCK(.Cells(i, 3).Value, "0") '仕訳借方科目コード
-                KamokuCD2 = NCK(.Cells(i, 5).Value, "0") '仕訳貸方科目コード
-                TekiyouCD2 = NCK(.Cells(i, 12).Value, "0") '仕訳摘要コード
+                If fMain.TabControl1.SelectedIndex = 0 Then
+                    KamokuCD1 = NCK(.Cells(i, 5).Value, "") & NCK(.Cells(i, 6).Value, "") '仕訳借方科目コード
+                    KamokuCD2 = NCK(.Cells(i, 2).Value, "") '仕訳貸方科目コード
+                    TekiyouCD2 = NCK(.Cells(i, 13).Value, "0") '仕訳摘要コード
+                Else
+                    KamokuCD1 = NCK(.Cells(i, 3).Value, "0") '仕訳借方科目コード
+                    KamokuCD2 = NCK(.Cells(i, 5).Value, "0") '仕訳貸方科目コード
+                    TekiyouCD2 = NCK(.Cells(i, 12).Value, "0") '仕訳摘要コード
+                End If
 
                 If KamokuCD1 <> "" Then
 
@@ -321,11 +335,19 @@ Public Class frmTekiyou
                     .Cells(.RowCount - 1, 1).Value = objREAD.Item("AITESAKI_NAME").ToString
                     i = i + 1
                 Loop
+                objREAD.Close()
 
             Catch ex As Exception
                 fnSetAitesakiList = -1
+                If objCON.State = ConnectionState.Open Then
+                    objCON.Close()
+                End If
                 Exit Function
             End Try
+
+            If objCON.State = ConnectionState.Open Then
+                objCON.Close()
+            End If
 
             If i = 0 Then
                 fnSetAitesakiList = 1
@@ -345,7 +367,7 @@ Public Class frmTekiyou
     Function fnTekiyouUpdate() As Integer
         ' Replaces every stored description of this member and account with the rows now in
         ' sprdTekiyou, all in one transaction. An empty grid deletes them all. Returns 0, or -1
-        ' after a message and rollback.
+        ' after a message, with a rollback once the transaction has begun.
         Dim objCMD As OleDb.OleDbCommand
         Dim objCMD1 As OleDb.OleDbCommand
         Dim objCON As New OleDb.OleDbConnection
@@ -355,8 +377,14 @@ Public Class frmTekiyou
         '接続の設定
         objCON.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & System.Windows.Forms.Application.StartupPath & "\aoiro5_h.mdb"
 
-        ' Open is outside the Try, so a failure to connect goes to the caller.
-        objCON.Open()
+        ' A failure to connect shows a message and returns -1.
+        Try
+            objCON.Open()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            fnTekiyouUpdate = -1
+            Exit Function
+        End Try
         Dim objTRN As OleDb.OleDbTransaction = objCON.BeginTransaction()
         Try
             strSQL = "delete from MST_TEKIYOU"
@@ -646,6 +674,10 @@ Public Class frmTekiyou
 
             'マスタから科目の情報を取得
             iRtn = fnApp_GetKamokuInfo(fMain.lblKaiinnNo.Text, fMain.txtSNo.Text, TekiyouKamoku)
+            If iRtn = -1 Then
+                LoadErrFlg = True
+                Exit Sub
+            End If
             iRtn = fnApp_GetZeikubunInfo(dtbl)
             If iRtn = -1 Then
                 LoadErrFlg = True
@@ -808,7 +840,7 @@ Public Class frmTekiyou
                 ' Stored text is description & counterparty & "(x)", as built in cmdOK_Click. The
                 ' parts are removed from the end, e.g. "RentABC(y)" → "RentABC" → "Rent". The
                 ' counterparty name comes from the row selected above.
-                If (ZeiKubunCD <> "") And (ZeiKubunCD <> "0") Then
+                If (ZeiKubunCD <> "") And (ZeiKubunCD <> "0") AndAlso Len(sTekiyou) >= 3 AndAlso Mid$(sTekiyou, Len(sTekiyou) - 2, 1) = "(" AndAlso Strings.Right(sTekiyou, 1) = ")" Then
                     '税区分がある場合は末尾の税区分の表示を除く
                     sTekiyou = Strings.Left(sTekiyou, Len(sTekiyou) - 3)
                 End If
@@ -1134,7 +1166,7 @@ Public Class frmTekiyou
             '摘要がない、かつ、税区分コード選択されていないなら確定しない
             If Tekiyou = "" And ZeikubunCD = 0 Then
                 MessageBox.Show("税区分が「なし」の場合は、空白の摘要を作成することはできません。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                .SetActiveCell(.RowCount - 1, 1)
+                .SetActiveCell(.ActiveRowIndex, 1)
                 Exit Sub
             End If
             ' Re-sorting by code keeps cmdAdd_Click's gap search valid.
