@@ -368,6 +368,8 @@ Public Class FrmJ400
                 MessageBox.Show("印字対象データはありません。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
                 fnReportDataInsert = 1
+                WW_MyReader1.Close()
+                WW_DB.Close()
                 Exit Function
             End If
 
@@ -523,7 +525,9 @@ Public Class FrmJ400
             wFnReturn = fnSetReportData(WW_MyReader1, ReportData)
 
             If wFnReturn <> 0 Then
-
+                If WW_DB.State = ConnectionState.Open Then
+                    WW_DB.Close()
+                End If
                 fnReportDataInsert = -1
                 Exit Function
             End If
