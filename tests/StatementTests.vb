@@ -25,6 +25,7 @@ Public Class StatementTests
         f.txtSNo.Text = "2"
         f.cmdPrint.PerformClick()
         Assert.Equal(160000D, CDec(Scalar("SELECT ZANDAKA FROM REP_03 WHERE DENPYO_TUKI_F = 1 AND LAYOUT_FLG = 9")))
+        Assert.Equal("令和 令和", Scalar("SELECT GROUP_CONCAT(DISTINCT NENGOU_F || ' ' || NENGOU_T) FROM REP_03"))
         Assert.Empty(Dialogs.Messages)
     End Sub
 

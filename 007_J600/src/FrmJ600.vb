@@ -145,8 +145,8 @@ Public Class FrmJ600
         SqlStr = SqlStr & Strings.Right(objdata.workSyuuryouBi, 2) & ","
         SqlStr = SqlStr & objdata.workSyuuryouBi & ","
 
-        SqlStr = SqlStr & common.VC2(Strings.Left(objdata.swnengou1, 4)) & ","
-        SqlStr = SqlStr & common.VC2(Strings.Left(objdata.swnengou2, 4)) & ","
+        SqlStr = SqlStr & common.VC2(Strings.Left(objdata.swnengou1, 2)) & ","
+        SqlStr = SqlStr & common.VC2(Strings.Left(objdata.swnengou2, 2)) & ","
         SqlStr = SqlStr & "NULL" & ","
         SqlStr = SqlStr & "NULL" & ","
         SqlStr = SqlStr & common.VC2(commonApp.objKaiinn.Syougou) & ","
@@ -984,7 +984,7 @@ Public Class FrmJ600
                 '１ヶ月分データ挿入
                 wRet = fnReportDataInsert(cn, tran, i)
                 If wRet <> 0 Then
-                    tran.Rollback()
+                    If tran.Connection IsNot Nothing Then tran.Rollback()
                     If cn.State = ConnectionState.Open Then cn.Close()
                     Return -1
                 End If
@@ -994,7 +994,7 @@ Public Class FrmJ600
             For i = 1 To endTuki
                 wRet = fnReportDataInsert(cn, tran, i)
                 If wRet <> 0 Then
-                    tran.Rollback()
+                    If tran.Connection IsNot Nothing Then tran.Rollback()
                     If cn.State = ConnectionState.Open Then cn.Close()
                     Return -1
                 End If
@@ -1010,7 +1010,7 @@ Public Class FrmJ600
                 '１ヶ月分データ挿入
                 wRet = fnReportDataInsert(cn, tran, i)
                 If wRet <> 0 Then
-                    tran.Rollback()
+                    If tran.Connection IsNot Nothing Then tran.Rollback()
                     If cn.State = ConnectionState.Open Then cn.Close()
                     Return -1
                 End If

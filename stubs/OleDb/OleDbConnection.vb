@@ -132,6 +132,14 @@ Namespace Global.System.Data.OleDb
             Me.Name = name
         End Sub
 
+        ' The connection while the transaction is unfinished; Nothing once it is committed or rolled back.
+        Public ReadOnly Property Connection As OleDbConnection
+            Get
+                If mConnection.Transaction IsNot Me Then Return Nothing
+                Return mConnection
+            End Get
+        End Property
+
         Public Sub Commit()
             If mConnection.Transaction IsNot Me Then Throw New InvalidOperationException("The transaction has completed.")
             mConnection.Execute("RELEASE " & Name)
