@@ -337,6 +337,15 @@ Public Class frmJ800
 
             '該当科目累計の抽出
             ret = fnkei(Swtaisyounen, TaisyouIndex, nKaisihizuke, Syuuryoubi, kamokuCd, kei, 1)
+            If ret <> 0 Then
+                'エラーの場合は、処理終了
+                fnReportDataInsert = -1
+
+                If cn2.State = ConnectionState.Open Then
+                    cn2.Close()
+                End If
+                Exit Function
+            End If
 
             ' Only parent-account amounts feed the section totals. For Div 0, code 55 goes to
             ' KeiLt and 57 to KeiKen; for Div 1, codes 55 to 57 all go to KeiLt. Any other account
