@@ -49,6 +49,19 @@ Public Class LedgerEntryTests
         Assert.Equal({"02/15", "5501", "20000", "3", "20000"}, {0, 1, 3, 6, 7}.Select(Function(c) Convert.ToString(sh.Cells(0, c).Value)))
     End Sub
 
+    ' In the current year a partner's opening balance counts in the balance before the first day shown, as the
+    ' account's own does, also under an income account.
+    <Fact>
+    Public Sub PartnerOpeningBalanceOfAnIncomeAccount()
+        If RanInProgramFolder(Me) Then Return
+        Execute("INSERT INTO MST_AITESAKI VALUES (1, 1, 5501, 5, '得意先5', 1000, '', 0)")
+        Journal(20260110, 1601, 5501, 50000, aite:=5)
+        Dim form = Ledger("5501", "02/01")
+        form.cmbAiteCD.SelectedIndex = 1
+        form.cmdConfAite.PerformClick()
+        Assert.Equal("51,000", form.lblZenjituZandaka.Text)
+    End Sub
+
     ' 保存 replaces the shown entries: the changed amount is stored on the same entry and shows again on reopening.
     <Fact>
     Public Sub EditedAmountSavedAndReadBack()

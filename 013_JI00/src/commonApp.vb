@@ -144,6 +144,7 @@ Module commonApp
             ' Returns 1 when no partners match. The filled, empty table is still handed back.
             If tbAitesali.Rows.Count = 0 Then
                 ' データがない時
+                If cnAccess.State = ConnectionState.Open Then cnAccess.Close()
                 Return 1
             End If
         Catch ex As Exception
@@ -253,9 +254,9 @@ Module commonApp
             cnAccess.Open()
             cmdDB = fnApp_CreateCommand(ssql, cnAccess, prm)
             drAccess = cmdDB.ExecuteReader()
-            ' The partner's opening balance is ignored whenever the account's Yobi1 is 2, whatever
-            ' NendoKubun is. The date floor below is added only when NendoKubun is also 1.
-            If drAccess.Read() = False Or objKamoku.Yobi1 = 2 Then
+            ' The partner's opening balance is ignored when the account's Yobi1 is 2 and
+            ' NendoKubun is 1. The date floor below is added only when NendoKubun is also 1.
+            If drAccess.Read() = False Or (NendoKubun = 1 And objKamoku.Yobi1 = 2) Then
                 ' データがない時
                 izen = 0
             Else

@@ -160,12 +160,12 @@ Module commonApp
             subApp_SetParams(cmRoutine, prm)
             drRoutine = cmRoutine.ExecuteReader()
 
-            ' The opening balance is zeroed whenever Yobi1 = 2, whatever NendoKubun is. The date
-            ' floor on the totals below applies only when NendoKubun = 1 as well. If the range
+            ' The opening balance is zeroed when NendoKubun = 1 and Yobi1 = 2, as in fnApp_ZenZan2,
+            ' where the date floor on the totals below also applies. If the range
             ' lookup matches several rows, only the first row read gives the opening balance, and
             ' the query sets no order.
             If drRoutine.Read() = False Or _
-               objKamoku.Yobi1 = 2 Then
+               (NendoKubun = 1 And objKamoku.Yobi1 = 2) Then
                 kisyuzan = 0
             Else
                 kisyuzan = NCK(drRoutine.Item("KAMOKU_KISYUZAN").ToString, "0")
