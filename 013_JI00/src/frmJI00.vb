@@ -417,6 +417,7 @@ Public Class frmJI00
             myread = mycom.ExecuteReader()
 
             If Not myread.Read() Then
+                If mycn.State = ConnectionState.Open Then mycn.Close()
                 Return (1)
             End If
 
@@ -707,6 +708,7 @@ Public Class frmJI00
 
         'REP_06に書き込みレコードをセットする
         posKai = 1
+        Try
         For loopTuki = 0 To autu.Rows.Count - 1
 
             MKamokuCD = NCK(autu.Rows(loopTuki).Item("MKAMOKU_CD").ToString(), "")
@@ -865,6 +867,9 @@ Public Class frmJI00
 
 
         Next
+        Finally
+            If mycn.State = ConnectionState.Open Then mycn.Close()
+        End Try
 
         Return (0)
 
@@ -915,7 +920,7 @@ Public Class frmJI00
 
         ret = fnReportDataInsert(mycn, mytran)
         If ret <> 0 Then
-            mytran.Rollback()
+            If mytran.Connection IsNot Nothing Then mytran.Rollback()
             If mycn.State = ConnectionState.Open Then
                 mycn.Close()
                 Exit Sub

@@ -768,7 +768,7 @@ Public Class frmJK00
         'レポート基本情報登録処理、
         ret = Me.fnReportDataInsert(TranCn, tran)
         If ret = -1 Then
-            tran.Rollback()
+            If tran.Connection IsNot Nothing Then tran.Rollback()
             If TranCn.State = ConnectionState.Open Then TranCn.Close()
             Exit Sub
         ElseIf ret = 1 Then
