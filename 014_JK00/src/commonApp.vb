@@ -342,6 +342,9 @@ Module commonApp
 
             ' On an empty result the method returns 1 with the empty table.
             If tbAitesali.Rows.Count = 0 Then
+                If cnRoutine.State = ConnectionState.Open Then
+                    cnRoutine.Close()
+                End If
                 Return 1
             End If
 
