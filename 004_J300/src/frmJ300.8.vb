@@ -308,12 +308,11 @@ Partial Public Class FrmJ300
         sprdFurikae.Sheets(0).Models.Selection.SelectionPolicy = FarPoint.Win.Spread.Model.SelectionPolicy.Single
 
         sprdNikkei.Sheets(0).Models.Selection.SelectionPolicy = FarPoint.Win.Spread.Model.SelectionPolicy.Single
-        'De No.7408(start)グレー枠を明るいグレーで薄くスマートに
+        'グレー枠を明るいグレーで薄くスマートに
 
         sprdFurikae.FocusRenderer = New FarPoint.Win.Spread.SolidFocusIndicatorRenderer(Color.DarkGray, 2)
         sprdNikkei.FocusRenderer = New FarPoint.Win.Spread.SolidFocusIndicatorRenderer(Color.DarkGray, 2)
 
-        'De No.7408(end)グレー枠を明るいグレーで薄くスマートに
         My.Computer.Clipboard.Clear()
 
         ' Index 0 is the executable path, so at least one command-line argument is required; "0"
@@ -530,7 +529,7 @@ Partial Public Class FrmJ300
 
         sprdFurikae.ShowRow(0, sprdFurikae.Sheets(0).RowCount - 1, FarPoint.Win.Spread.VerticalPosition.Center)
 
-        'ＢＧＮ009 Start 確定後、ＴＡＢを押下せずにデータ入力を行えるように対応
+        '確定後、ＴＡＢを押下せずにデータ入力を行えるように対応
         sprdNikkei.Sheets(0).SetActiveCell(1, 0)
 
         sprdNikkei.Sheets(0).Cells(sprdNikkei.Sheets(0).ActiveRowIndex, sprdNikkei.Sheets(0).ActiveColumnIndex).BackColor = ColorTranslator.FromOle(RGB(249, 255, 227))
@@ -539,7 +538,6 @@ Partial Public Class FrmJ300
         sprdFurikae.Sheets(0).Cells(sprdFurikae.Sheets(0).ActiveRowIndex, sprdFurikae.Sheets(0).ActiveColumnIndex).BackColor = ColorTranslator.FromOle(RGB(249, 255, 227))
 
 
-        'ＢＧＮ009 End
         TabControl1.Focus()
 
         If TabControl1.SelectedIndex = 0 Then
@@ -647,7 +645,6 @@ Partial Public Class FrmJ300
         Dim stAns As String
         sTmpDate = commonApp.fnApp_ConvNen(objKaiinn.Kisyunbi, lblNen.Text, txtDenpyouTukihi.Text)
 
-        '想定外修正再追加80
         If gChangeItemF = 1 Then
             stAns = "検索するためには、データを保存する必要があります。" & vbCrLf
             stAns = stAns & "保存ボタンをクリックしてから、検索ボタンを押しなおしてください。"
@@ -661,13 +658,11 @@ Partial Public Class FrmJ300
 
     Private Sub sprdNikkei_CellClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles sprdNikkei.CellClick
 
-        '想定外修正再追加50(start)
         If sprdNikkei.Sheets(0).Cells(e.Row, e.Column).Locked = True Then
             e.Cancel = True
             Exit Sub
         End If
 
-        '想定外修正再追加50(end)
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
             'マウスの右クリック
@@ -710,7 +705,7 @@ Partial Public Class FrmJ300
 
     Private Sub sprdFurikae_CellClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles sprdFurikae.CellClick
         '　右クリック→「行のコピー」「行の貼り付け」「行の削除」が表示されるメニュー
-        'Ｖ１　１２３４_1　行編集の右クリックメニュー位置を変更
+        '行編集の右クリックメニュー位置を変更
         Dim r As System.Windows.Forms.ContextMenu
         r = New System.Windows.Forms.ContextMenu
         Dim Furikae As clsFurikaeData
