@@ -62,7 +62,7 @@ Public Class frmCommandTouroku
 
         fnSelectAitesaki = 0
     End Function
-    Private Sub sprdFurikae_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles sprdCommand.ButtonClicked
+    Private Sub sprdCommand_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles sprdCommand.ButtonClicked
         Dim MyOleDbConnection As New System.Data.OleDb.OleDbConnection
         Dim TextCellType1 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType
         Dim rtn As Integer
@@ -73,8 +73,8 @@ Public Class frmCommandTouroku
         MyOleDbConnection.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\aoiro5_h.mdb"
 
         rtn = MessageBox.Show("削除してよろしいですか？", "青色会計ソフトVer5.0", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-        ' DialogResult.No is 7, so answering No leaves the shortcut and the grid untouched.
-        If rtn = 7 Then
+        ' Answering No leaves the shortcut and the grid untouched.
+        If rtn = DialogResult.No Then
             Exit Sub
         End If
 
