@@ -2,7 +2,7 @@ Public Class frmKensaku
 
     Dim LoadErrFlg As Boolean
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCode1.TextChanged
+    Private Sub txtCode1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCode1.TextChanged
 
     End Sub
 

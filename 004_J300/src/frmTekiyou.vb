@@ -1155,7 +1155,7 @@ Public Class frmTekiyou
     ''' <summary>
     ''' Accepts an added or edited row, re-sorts by code, and returns the grid to row selection.
     ''' </summary>
-    Private Sub cmdConf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditConf.Click
+    Private Sub cmdEditConf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditConf.Click
         Dim TekiyouSheet As New FarPoint.Win.Spread.SheetView
         TekiyouSheet = sprdTekiyou.Sheets(0)
         With TekiyouSheet
