@@ -160,10 +160,9 @@ Module commonApp
             subApp_SetParams(cmRoutine, prm)
             drRoutine = cmRoutine.ExecuteReader()
 
-            ' The opening balance is zeroed when NendoKubun = 1 and Yobi1 = 2, as in fnApp_ZenZan2,
-            ' where the date floor on the totals below also applies. If the range
-            ' lookup matches several rows, only the first row read gives the opening balance, and
-            ' the query sets no order.
+            ' As in fnApp_ZenZan2, the opening balance is zeroed only when NendoKubun = 1 and Yobi1 = 2,
+            ' the case in which the totals below start at kisyubi. If the range lookup matches several
+            ' rows, only the first row read gives the opening balance, and the query sets no order.
             If drRoutine.Read() = False Or _
                (NendoKubun = 1 And objKamoku.Yobi1 = 2) Then
                 kisyuzan = 0
