@@ -69,6 +69,11 @@ Public Module Host
             sno, day \ 10000, day \ 100 Mod 100, day Mod 100, day, kari, kari \ 100, kari Mod 100, kasi, kasi \ 100, kasi Mod 100, amount, aite))
     End Sub
 
+    ' Calls a control's protected On… method, as its window would on that input.
+    Public Sub Raise(c As Control, handler As String, e As EventArgs)
+        c.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
     Public Sub Execute(sql As String)
         Using cn = Db(), cmd = cn.CreateCommand()
             cmd.CommandText = sql
