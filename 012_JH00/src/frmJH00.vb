@@ -777,50 +777,52 @@ Public Class frmJH00
             Exit Sub
         End If
 
-        strSQL = "Select * from MST_SIWAKE_KEY"
-        strSQL = strSQL & "  Where KAIINN_NO=" & objKaiinn.KaiinnNo
-        strSQL = strSQL & " and KAIINN_SNO=" & objKaiinn.KaiinnSno
-        strSQL = strSQL & " and AITESAKI_CD=" & AitesakiCD
-        Try
-            ' The reader from the DAT_SIWAKE query is still open on cn; closing and reopening
-            ' frees the connection for the next command.
-            If cn.State = ConnectionState.Open Then
-                cn.Close()
-            End If
-            cn.Open()
-            Dim rtn As Integer
-            cmd = New OleDbCommand(strSQL, cn)
-            dr = cmd.ExecuteReader()
-            If dr.Read Then
-                msg = "削除しようとしている相手先は"
-                msg = msg & Chr(13) & Chr(10)
-                msg = msg & "コマンド「" & dr.Item("COMMAND").ToString & "」に登録されています。"
-                msg = msg & Chr(13) & Chr(10)
-                msg = msg & "コマンドを削除してよろしいですか?"
-                yn = MessageBox.Show(msg, "青色会計ソフトVer5.0", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                If yn = Windows.Forms.DialogResult.No Then
-                    If cn.State = ConnectionState.Open Then
-                        cn.Close()
-                    End If
-                    Exit Sub
+        If AitesakiCD <> "" Then
+            strSQL = "Select * from MST_SIWAKE_KEY"
+            strSQL = strSQL & "  Where KAIINN_NO=" & objKaiinn.KaiinnNo
+            strSQL = strSQL & " and KAIINN_SNO=" & objKaiinn.KaiinnSno
+            strSQL = strSQL & " and AITESAKI_CD=" & AitesakiCD
+            Try
+                ' The reader from the DAT_SIWAKE query is still open on cn; closing and reopening
+                ' frees the connection for the next command.
+                If cn.State = ConnectionState.Open Then
+                    cn.Close()
                 End If
-                'コマンドテーブルから削除
-                rtn = fnDeleteCommand(AitesakiCD)
-                If rtn <> 0 Then
-                    MessageBox.Show("コマンドテーブルから削除できません。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    If cn.State = ConnectionState.Open Then
-                        cn.Close()
+                cn.Open()
+                Dim rtn As Integer
+                cmd = New OleDbCommand(strSQL, cn)
+                dr = cmd.ExecuteReader()
+                If dr.Read Then
+                    msg = "削除しようとしている相手先は"
+                    msg = msg & Chr(13) & Chr(10)
+                    msg = msg & "コマンド「" & dr.Item("COMMAND").ToString & "」に登録されています。"
+                    msg = msg & Chr(13) & Chr(10)
+                    msg = msg & "コマンドを削除してよろしいですか?"
+                    yn = MessageBox.Show(msg, "青色会計ソフトVer5.0", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                    If yn = Windows.Forms.DialogResult.No Then
+                        If cn.State = ConnectionState.Open Then
+                            cn.Close()
+                        End If
+                        Exit Sub
                     End If
-                    Exit Sub
+                    'コマンドテーブルから削除
+                    rtn = fnDeleteCommand(AitesakiCD)
+                    If rtn <> 0 Then
+                        MessageBox.Show("コマンドテーブルから削除できません。", "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        If cn.State = ConnectionState.Open Then
+                            cn.Close()
+                        End If
+                        Exit Sub
+                    End If
                 End If
-            End If
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            If cn.State = ConnectionState.Open Then
-                cn.Close()
-            End If
-            Exit Sub
-        End Try
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "青色会計ソフトVer5.0", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                If cn.State = ConnectionState.Open Then
+                    cn.Close()
+                End If
+                Exit Sub
+            End Try
+        End If
 
         sv.RemoveRows(sv.ActiveRowIndex, 1)
         If sv.RowCount <= 0 Then
@@ -983,6 +985,9 @@ Public Class frmJH00
         End Try
         If cn.State = ConnectionState.Open Then
             cn.Close()
+        End If
+        If cmbKamokuCD.Items.Count = 0 Then
+            Exit Sub
         End If
         cmbKamokuCD.SelectedIndex = 0
 
