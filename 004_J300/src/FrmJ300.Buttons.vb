@@ -709,7 +709,7 @@ Partial Public Class FrmJ300
         If intCnt = 0 Then
             ' Text without a slash is read as digits. 405 pads to 0405, which gives month 04 and
             ' day 05.
-            strDate = Format(CInt(txtDenpyouTukihi.Text), "0000")
+            strDate = Format(Val(txtDenpyouTukihi.Text), "0000")
 
             ' The value from fnApp_ConvNen is put in front as the year part so IsDate can check
             ' the whole date.

@@ -413,6 +413,8 @@ Partial Public Class FrmJ300
             txtDenpyouTukihi.Focus()
             Exit Sub
         End If
+        ' Zero-padded to MM/dd, the form that the day's balance below and the save and delete read.
+        txtDenpyouTukihi.Text = Format(CDate(sTmpDate & "/" & txtDenpyouTukihi.Text), "MM/dd")
         '会員情報・個別情報の取得
 
         fnReturn = commonApp.fnApp_GetKaiinnInfo(lblKaiinnNo.Text, txtSNo.Text)
@@ -439,8 +441,8 @@ Partial Public Class FrmJ300
 
 
         sTargetDate = sTmpDate
-        ' Appends MMDD taken from the two ends of the text, e.g. "04/15" adds "0415"; this assumes
-        ' a zero-padded MM/DD.
+        ' Appends MMDD taken from the two ends of the text, e.g. "04/15" adds "0415"; the text was
+        ' padded to MM/dd above.
         sTargetDate = sTargetDate & Microsoft.VisualBasic.Left(Microsoft.VisualBasic.Trim(txtDenpyouTukihi.Text), 2)
         sTargetDate = sTargetDate & Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Trim(txtDenpyouTukihi.Text), 2)
 
