@@ -1091,7 +1091,7 @@ Public Class frmInputMoto
 
                 rc = fnSaveData()
 
-                If rc = 1 Then
+                If rc <> 0 Then
                     e.Cancel = True
                 End If
 
@@ -1344,6 +1344,8 @@ Public Class frmInputMoto
             Exit Sub
 
         End If
+        ' Zero-padded to MM/dd, the form that Left and Right read below and when the lines load.
+        txtKaisiTukihi.Text = Format(CDate(strKaisyuubi & "/" & txtKaisiTukihi.Text), "MM/dd")
 
         strKaisieTuki = Format(CInt(strKaisyuubi), "0000") & Microsoft.VisualBasic.Left(txtKaisiTukihi.Text, 2) & Microsoft.VisualBasic.Right(txtKaisiTukihi.Text, 2)
 
@@ -1359,6 +1361,8 @@ Public Class frmInputMoto
             Exit Sub
 
         End If
+        ' Zero-padded to MM/dd, the form that Left and Right read below and when the lines load.
+        txtSyuuryouTukihi.Text = Format(CDate(strSyureobi & "/" & txtSyuuryouTukihi.Text), "MM/dd")
 
         strSyuuryouTuki = Format(CInt(strSyureobi), "0000") & Microsoft.VisualBasic.Left(txtSyuuryouTukihi.Text, 2) & Microsoft.VisualBasic.Right(txtSyuuryouTukihi.Text, 2)
 
@@ -1577,7 +1581,7 @@ Public Class frmInputMoto
             flg = InStr(1, sender.Text, "/")
 
             If flg = 0 Then
-                strKizuki = Format(CInt(sender.Text), "0000")
+                strKizuki = Format(Val(sender.Text), "0000")
                 strKizuki = yyyy & "/" & Microsoft.VisualBasic.Left(strKizuki, 2) & "/" & Microsoft.VisualBasic.Right(strKizuki, 2)
             Else
                 strKizuki = yyyy & "/" & sender.Text
@@ -1705,7 +1709,7 @@ Public Class frmInputMoto
 
                 rc = fnSaveData()
 
-                If rc = 1 Then
+                If rc <> 0 Then
                     Exit Sub
                 End If
 
@@ -2271,7 +2275,7 @@ Public Class frmInputMoto
 
                 rc = fnSaveData()
 
-                If rc = 1 Then
+                If rc <> 0 Then
                     Exit Sub
                 End If
 
