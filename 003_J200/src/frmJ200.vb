@@ -568,7 +568,7 @@ Public Class frmJ200
                             Exit Do
                         End If
                         i = i + 1
-                    Loop While (1 = 1)
+                    Loop While (Row + i < Sp_Kamoku.RowCount)
                     Sp_Kamoku.Cells(Row, 3).Value = sumKamokuZan
                 End If
             End If
