@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports FarPoint.Win.Spread
 Imports Xunit
 
@@ -118,8 +117,9 @@ Public Class JournalEntryTests
         Assert.Equal(Color.Red, sh.Cells(r, 0).ForeColor)
     End Sub
 
-    ' 一日分のデータ削除 removes the entries of the header's day only, whatever range is shown. 確定 again for that day
-    ' alone (range 日) shows it empty: the household consumption deleted with it is not kept for saving.
+    ' 一日分のデータ削除 removes the entries of the header's day only, whatever range is shown. A pasted date that is no
+    ' date stays as it is when the box is left. 確定 again for that day alone (range 日), typed 4/15, shows it as 04/15
+    ' and empty: the household consumption deleted with it is not kept for saving.
     <Fact>
     Public Sub DayDeleted()
         If RanInProgramFolder(Me, "1") Then Return
@@ -133,8 +133,13 @@ Public Class JournalEntryTests
         form.cmdDel.PerformClick()
         Assert.Equal({"データを削除します。よろしいですか？"}, Dialogs.Messages.Take(1))
         Assert.Equal("20260416", Convert.ToString(Scalar("SELECT GROUP_CONCAT(DENPYO_DATE) FROM DAT_SIWAKE")))
+        form.txtDenpyouTukihi.Text = "4a"
+        Raise(form.txtDenpyouTukihi, "OnValidating", New System.ComponentModel.CancelEventArgs())
+        Assert.Equal("4a", form.txtDenpyouTukihi.Text)
+        form.txtDenpyouTukihi.Text = "4/15"
         form.cmbHyoujiHani.SelectedIndex = 0
         form.cmdConf.PerformClick()
+        Assert.Equal("04/15", form.txtDenpyouTukihi.Text)
         Assert.Equal("", form.txtKajiSyouhi.Text)
         form.cmdUp.PerformClick()
         Assert.Equal("20260416", Convert.ToString(Scalar("SELECT GROUP_CONCAT(DENPYO_DATE) FROM DAT_SIWAKE")))
@@ -363,9 +368,5 @@ Public Class JournalEntryTests
             If sh.Rows(i).Visible Then y += CInt(sh.Rows(i).Height)
         Next
         Raise(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, clicks, x, y, 0))
-    End Sub
-
-    Private Sub Raise(c As Control, handler As String, e As EventArgs)
-        c.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
     End Sub
 End Class

@@ -15,7 +15,8 @@ Public Class LedgerEntryTests
     End Function
 
     ' Cash from 02/01: the balance before (opening 1,000 + 50,000 - 12,000), then each entry of the account with the
-    ' balance after it; another account's entry is not listed; a blank row waits for a new entry.
+    ' balance after it; another account's entry is not listed; a blank row waits for a new entry. From 2/1 typed
+    ' without padding: the same balance. A pasted date that is no date stays as it is when the box is left.
     <Fact>
     Public Sub ListsEntriesWithRunningBalance()
         If RanInProgramFolder(Me) Then Return
@@ -31,6 +32,13 @@ Public Class LedgerEntryTests
         Assert.Equal(3, sh.RowCount)
         Assert.Equal({"02/05", "1601", "売掛金-01", "30000", "", "69000"}, {0, 1, 2, 3, 4, 7}.Select(Function(c) Convert.ToString(sh.Cells(0, c).Value)))
         Assert.Equal({"03/01", "32", "事業主貸", "", "5000", "64000"}, {0, 1, 2, 3, 4, 7}.Select(Function(c) Convert.ToString(sh.Cells(1, c).Value)))
+        form.Close()
+        form = Ledger("1100", "2/1")
+        Assert.Equal({"02/01", "39,000"}, {form.txtKaisiTukihi.Text, form.lblZenjituZandaka.Text})
+        form.cmdCancel.PerformClick()
+        form.txtKaisiTukihi.Text = "2a"
+        Raise(form.txtKaisiTukihi, "OnValidating", New System.ComponentModel.CancelEventArgs())
+        Assert.Equal("2a", form.txtKaisiTukihi.Text)
     End Sub
 
     ' An account with partners asks for one first (すべて or a code) and then lists that partner's entries.

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports FarPoint.Win.Spread
 Imports Xunit
 
@@ -142,7 +141,8 @@ Public Class SettingsTests
         Assert.Equal("7,000", g.lblKisyuzanKei.Text)
     End Sub
 
-    ' 削除 refuses a partner with journal rows and removes one without, which 保存 then drops from MST_AITESAKI.
+    ' 削除 refuses a partner with journal rows and removes one without, which 保存 then drops from MST_AITESAKI; a new
+    ' row given a name but no code is removed too.
     <Fact>
     Public Sub JH00DeletePartner()
         If RanInProgramFolder(Me, "2") Then Return
@@ -154,6 +154,11 @@ Public Class SettingsTests
         Assert.Contains("削除しようとしている相手先は仕訳データが存在します。" & vbCrLf & "削除することはできません。", Dialogs.Messages)
         Assert.Equal(2, sh.RowCount)
         sh.SetActiveCell(1, 1)
+        f.cmdDel.PerformClick()
+        Assert.Equal(1, sh.RowCount)
+        f.cmdAdd.PerformClick()
+        sh.SetActiveCell(1, 1)
+        TypeIn(f.sprdAitesaki, "得意先9")
         f.cmdDel.PerformClick()
         Assert.Equal(1, sh.RowCount)
         f.cmdSave.PerformClick()
@@ -206,7 +211,8 @@ Public Class SettingsTests
         Assert.Equal({"1201 1 銀行1", "1601 2 得意先1", "1601 3 得意先2", "3401 4 仕入先1", "1201 5 銀行5", "1400 6 銀行6"}, seen)
     End Sub
 
-    ' "3": a general branch is refused; a real-estate branch lists its tenants with remarks; a new tenant is
+    ' "3": a general branch is refused, and a real-estate branch without an income account lists nothing and keeps the
+    ' branch box; a real-estate branch lists its tenants with remarks; a new tenant is
     ' saved with its balance rolled up into 保証金 (3500); 印刷プレビュー prints code, name, balance and remarks.
     <Fact>
     Public Sub JH00TenantsOfARealEstateBranch()
@@ -217,6 +223,11 @@ Public Class SettingsTests
         f.cmdEdabanConf.PerformClick()
         Assert.Contains("指定された枝番の決算書区分は「一般」です。", Dialogs.Messages)
         Assert.Equal(0, f.cmbKamokuCD.Items.Count)
+        Execute("INSERT INTO MST_KAIINN SELECT * FROM MST_KAIINN WHERE KAIINN_SNO = 2; UPDATE MST_KAIINN SET KAIINN_SNO = 3 WHERE rowid = last_insert_rowid()")
+        f.txtSNo.Text = "3"
+        f.cmdEdabanConf.PerformClick()
+        Assert.Equal(0, f.cmbKamokuCD.Items.Count)
+        Assert.True(f.txtSNo.Enabled)
         f.txtSNo.Text = "2"
         f.cmdEdabanConf.PerformClick()
         Assert.Equal({"5501(収入55-01)"}, f.cmbKamokuCD.Items.Cast(Of String)())
@@ -293,9 +304,5 @@ Public Class SettingsTests
         Raise(grid, "OnKeyPress", New KeyPressEventArgs(text(0)))
         If grid.EditingControl IsNot Nothing Then grid.EditingControl.Text = text
         Raise(If(grid.EditingControl, grid), "OnKeyDown", New KeyEventArgs(Keys.Enter))
-    End Sub
-
-    Private Sub Raise(c As Control, handler As String, e As EventArgs)
-        c.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
     End Sub
 End Class
